@@ -1,0 +1,77 @@
+Option Compare Text
+Option Strict Off
+Option Explicit On
+
+Partial Public Class frmPLOTSY
+    Inherits System.Windows.Forms.Form
+
+    'handles the opening of graphs and data sources
+    Private Sub tsOpenGraph_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmOpenGraph.Click, tsmOpenGraphTemplate.Click, tsmOpenDataSource.Click, tsbOpenGraph.Click
+        'to ensure that it is generic to how this module is used for loading different types of files, this routine has been made because this code is the same no matter what will be opened
+
+        Dim nChr As Integer                                                             'number of chrs position in file name
+        Dim strName As String
+        Dim NWD As New OpenFileDialog
+        Dim bolRefreshGraph As Boolean
+        Dim intRefreshGraph As Integer = -1
+        Dim intRefreshDataSource As Integer = -1
+        Dim intFileType As Integer
+
+        'set up dialog object
+        If lstGraphTemplate.SelectedIndex = -1 Then
+            bolRefreshGraph = True
+        End If
+        NWD.Filter = "PLOTSY Graph (*.gph)|*.gph|PLOTSY Data Source (*.tdt)|*.tdt|PLOTSY Graph Template (*.grt)|*.grt"
+        NWD.Multiselect = True
+        ' Option Compare Text makes this type name match case-insensitive; Option Strict Off
+        ' allows the late-bound call on sender
+        Select Case sender.GetType.ToString
+            Case "System.Windows.Forms.ToolStripMenuItem" 'selecting from menu 
+                'uses tag on the menu item to select filter property
+                NWD.FilterIndex = Convert.ToInt16(CType(sender, ToolStripMenuItem).Tag) + 1 'filter index starts at 1
+            Case "System.Windows.Forms.ToolStripButton" 'using toolbar icons
+                'uses tag on the tool strip button to determine which filter is selected
+                NWD.FilterIndex = Convert.ToInt16(CType(sender, ToolStripButton).Tag) + 1 'filter index starts at 1
+            Case Else
+                'uses default filter index
+                NWD.FilterIndex = 1
+        End Select
+        ' Starts browsing in the user's own folder
+        NWD.InitialDirectory = modPLOTSY.pathUser
+        'open the dialog and load the file(s)
+        If NWD.ShowDialog = Windows.Forms.DialogResult.OK Then
+            For Each strName In NWD.FileNames
+                ' FileNames holds full paths, so the folder keeps its trailing backslash, e.g.
+                ' "C:\Data\a.gph" gives nChr 7, folder "C:\Data\" and name "a.gph"; with no
+                ' backslash nChr is -1, giving an empty folder and the whole name
+                nChr = strName.LastIndexOf("\"c) 'position of the last path separator, splitting the folder from the file name
+                'type selected will determine which parts must be loaded
+                intFileType = NWD.FilterIndex
+                'load one at a time the more specific files about a graph
+                Select Case intFileType
+                    Case 1 'Graphs contain data sources and graph templates
+                        'load the data source first, the graph template only follows if that succeeded
+                        intRefreshDataSource = modPLOTSY.LoadDataSource(strName.Substring(0, nChr + 1), strName.Substring(nChr + 1))
+                        ' A negative result skips the template for this file
+                        If intRefreshDataSource >= 0 Then
+                            intRefreshGraph = modPLOTSY.LoadGraphTemplate(strName.Substring(0, nChr + 1), strName.Substring(nChr + 1))
+                        End If
+                    Case 2
+                        intRefreshDataSource = modPLOTSY.LoadDataSource(strName.Substring(0, nChr + 1), strName.Substring(nChr + 1))
+                    Case 3
+                        intRefreshGraph = modPLOTSY.LoadGraphTemplate(strName.Substring(0, nChr + 1), strName.Substring(nChr + 1))
+                End Select
+            Next
+        End If
+        ' The dialog is released before refreshing, since only the collected indices are needed
+        ' from here
+        NWD.Dispose()
+        ' Both indices stay -1 when the dialog is cancelled, so nothing is refreshed
+        If intRefreshDataSource > -1 Then
+            RefreshDataSource(intRefreshDataSource)
+        End If
+        If intRefreshGraph > -1 Then
+            RefreshGraph(intRefreshGraph)
+        End If
+    End Sub
+End Class

@@ -1,0 +1,117 @@
+Option Compare Text
+Option Strict On
+Option Explicit On
+Imports System.IO
+Partial Public Class frmPLOTSY
+	Inherits System.Windows.Forms.Form
+
+	Private Sub SplitContainer1_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles SplitContainer1.SplitterMoved
+		' Both boxes keep their left offset and stretch to the panel's right edge.
+		grpGraph.Width = CType(SplitContainer1.Panel1.Width - grpGraph.Left, Integer)
+		grpRun.Width = CType(SplitContainer1.Panel1.Width - grpRun.Left, Integer)
+	End Sub
+	
+	
+	Private Sub tsmExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmExit.Click
+		Me.Close()
+	End Sub
+	
+	Private Sub tscRenameRunDescription_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscRenameDataSourceDescription.Click
+		RenameDataSource()
+	End Sub
+	
+	
+	
+	Private Sub tscDeleteRunData_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscDeleteDataSource.Click
+		DeleteRun()
+	End Sub
+
+	
+	Private Sub tsmGraphTempDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscDeleteGraphTemplate.Click
+		DeleteGraph()
+	End Sub
+	
+	
+	Private Sub tsmSaveGraphTemplate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscSaveGraphTemplate.Click, tsmSaveGraphTemplate.Click
+		Dim pp As SaveFileDialog
+		' Parts are concatenated with no separator added, so pathUser must end with a backslash.
+		' The trailing backslash here lets the file name be appended directly below.
+		Dim tempPath() As String = New String() {pathUser, AppInfo(Graph(glbGraphID).AppTypeID).AppType & "\"}
+		Dim pathString As String = ""
+		' Each folder level is created in turn. If one is still missing after creation, the method
+		' leaves before the dialog opens.
+		For x As Integer = 0 To tempPath.GetUpperBound(0)
+			pathString &= tempPath(x)
+			If Directory.Exists(pathString) = False Then
+				Directory.CreateDirectory(pathString)
+			End If
+			If Directory.Exists(pathString) = False Then
+				MessageBox.Show("Path could not be created!" & vbCrLf & (pathString))
+				Exit Sub
+			End If
+		Next
+		pp = New SaveFileDialog
+		pp.Filter = "PLOTSY Graph Template (*.grt)|*.grt"
+		pp.FilterIndex = 0
+		pp.Title = "Save Graph Template"
+		' An empty name is replaced on the graph itself, not only in the dialog.
+		If Graph(glbGraphID).Name = "" Then Graph(glbGraphID).Name = "UnNamed"
+		pp.FileName = pathString & FixFilename((Graph(glbGraphID).Name))
+		
+		'open dialog modal
+		If pp.ShowDialog = Windows.Forms.DialogResult.OK Then
+			If Not pp.FileName.EndsWith(".grt") Then pp.FileName += ".grt"
+			Dim rawFilename As String = Path.GetFileName(pp.FileName)
+			Dim folderPath As String = Path.GetFullPath(pp.FileName)
+			' Cuts the file name plus four more characters off the full path. The result is stored
+			' as the graph's Path.
+			folderPath = folderPath.Substring(0, folderPath.Length - rawFilename.Length - 4)
+			Graph(glbGraphID).FileName = rawFilename
+			Graph(glbGraphID).Path = folderPath
+			System.IO.File.WriteAllText(pp.FileName, modPLOTSY.txtGraphTemplate(Graph(glbGraphID)))
+		End If
+		pp.Dispose()
+		pp = Nothing
+	End Sub
+	
+	Private Sub tscThemes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscThemes.Click, tsmThemes.Click, tsbThemes.Click, butThemes.Click
+		SelectThemeRow(Graph(glbGraphID))
+		RefreshPagesVisible(Nothing, eRedraw.graph)
+	End Sub
+	
+	Private Sub tscSeries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscSeries.Click, tsmSeries.Click, butSeries.Click, tsbSeries.Click
+		SelectSeries(Graph(glbGraphID))
+		' The layout is recalculated before the refresh so the redraw uses it.
+		CalcGraphLayout(curLayoutID, glbGraphID, chkGraphOnly.Checked, eMode.screen)
+		RefreshPagesVisible(Nothing, eRedraw.graph)
+	End Sub
+
+	Private Sub lstGraphTemplate_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstGraphTemplate.MouseDown
+		If e.Button = Windows.Forms.MouseButtons.Right Then
+			' A right-click on empty space returns -1 here and clears the selection.
+			lstGraphTemplate.SelectedIndex = lstGraphTemplate.IndexFromPoint(e.Location)
+		End If
+	End Sub
+
+	'Select element when right-mouse clicked on it
+	Private Sub lstDataSource_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstDataSource.MouseDown
+		If e.Button = Windows.Forms.MouseButtons.Right Then
+			Dim itemBelowMouseButton As Integer = lstDataSource.IndexFromPoint(e.Location)
+			Dim mutipleSelection As Boolean = False
+			' Right-clicking an item that is already selected keeps the whole multi-selection, so
+			' menu commands act on all of it.
+			For i As Integer = 0 To lstDataSource.SelectedIndices.Count - 1
+				If lstDataSource.SelectedIndices(i) = itemBelowMouseButton Then
+					mutipleSelection = True
+					Exit For
+				End If
+			Next
+			' Otherwise the selection becomes just the clicked item. Off any item, IndexFromPoint
+			' gives -1, which leaves nothing selected.
+			If Not mutipleSelection Then
+				lstDataSource.SelectedIndices.Clear()
+				lstDataSource.SelectedIndex = lstDataSource.IndexFromPoint(e.Location)
+			End If
+		End If
+	End Sub
+End Class
