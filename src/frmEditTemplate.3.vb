@@ -150,7 +150,7 @@ Partial Public Class frmEditTemplate
         e.DrawBackground()
         ' -1 is passed when there is no item to draw; the background is still cleared first.
         If e.Index = -1 Then Exit Sub
-        Dim SerThmItem As clsSerThm = edtGraph.SerThm.Item(e.Index)
+        Dim SerThmItem As clsSerThm = edtGraph.SerThm(e.Index)
         'simulate a highlighted item.
         If Convert.ToBoolean(e.State And DrawItemState.Selected) Then
             symPen = Pens.White

@@ -508,9 +508,9 @@ Partial Public Class frmEditTemplate
             Case 0 'X Axis
                 frmPLOTSY.RefreshPagesVisible(True, eRedraw.XAxis + additional)
             Case 1 'Y1 Axis
-                frmPLOTSY.RefreshPagesVisible(True, eRedraw.YAxis1 + additional)
+                frmPLOTSY.RefreshPagesVisible(True, eRedraw.Y1axis + additional)
             Case 2 'Y2 Axis
-                frmPLOTSY.RefreshPagesVisible(True, eRedraw.YAxis2 + additional)
+                frmPLOTSY.RefreshPagesVisible(True, eRedraw.Y2axis + additional)
         End Select
 
     End Sub

@@ -88,6 +88,8 @@ Partial Public Class frmPLOTSY
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        ' Mono lays the content panel over the second tool strip row (the main menu) otherwise.
+        ToolStripContainer1.TopToolStripPanel.AutoSize = False
     End Sub
 
     'Form overrides dispose to clean up the component list.

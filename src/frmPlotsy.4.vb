@@ -494,7 +494,7 @@ Partial Public Class frmPLOTSY
                                 ' lookup list stores its index, and the theme becomes 3 if any
                                 ' word matches; otherwise it stays -3.
                                 curThemeIDBar = -3
-                                Dim themeWords() As String = .SerThm(iBar).ThemeString.Split(",", ";", ":")
+                                Dim themeWords() As String = .SerThm(iBar).ThemeString.Split(","c, ";"c, ":"c)
                                 If .defThemeColID <> -1 Then
                                     For Each ss As String In themeWords
                                         For i2 As Integer = 0 To AppInfo(curDataSource(JSourceID).AppTypeID).Lookup(.defThemeColID).Words.GetUpperBound(0)

@@ -125,12 +125,23 @@ Module modPLOTSY
         Graph = 128
         Legend = 256
         Table = 512
+        DataSelect = 1024
+        Zoom = 2048
+        None = 0
+        All = &H3FF
+        YAxis = Y1axis Or Y2axis
+        Series = Graph Or Legend
     End Enum
 
     Friend Enum eMode
         screen = 0
         printer = 1
         emf = 2
+    End Enum
+    Friend Enum eCalcPos
+        none = 0
+        start = 1
+        wd = 2
     End Enum
 
 #End Region

@@ -1,0 +1,58 @@
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The program keeps its data in modPLOTSY's globals: each test starts them afresh, with the user,
+''' temp and program folders in a new folder that holds the shipped examples, style.txt and layout.
+''' </summary>
+Friend Module TestSupport
+
+    Friend Function Fresh() As String
+        Dim root As String = Path.Combine(Path.GetTempPath(), "plotsy-test-" & Guid.NewGuid().ToString("N")) & "/"
+        Directory.CreateDirectory(root)
+        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
+        For Each f As String In Directory.GetFiles(Path.Combine(bin, "examples"))
+            File.Copy(f, root & Path.GetFileName(f))
+        Next
+        For Each f As String In New String() {"style.txt", "Standard.lay"}
+            File.Copy(Path.Combine(bin, f), root & f)
+        Next
+        pathUser = root : pathTemp = root : pathProg = root
+        DataSource = {} : curDataSource = {} : Graph = {} : glbGraphID = -1
+        AppInfo = {} : Colours = {} : Fonts = {} : LineStyle = {} : Layouts = {} : curLayoutID = -1
+        LoadStyles(root, "style.txt")
+        LoadLayout(root, "Standard.lay")
+        Return root
+    End Function
+
+    ''' <summary>Loads the shipped example data source and returns its index.</summary>
+    Friend Function LoadExample(ByVal root As String) As Integer
+        Return LoadDataSource(root, "Growth-Plot1.tdt")
+    End Function
+
+    ''' <summary>
+    ''' Closes the next modal window (a MessageBox or dialog) that the code under test opens, and
+    ''' returns a function that gives the text that window showed.
+    ''' </summary>
+    Friend Function CloseNextDialog(Optional ByVal result As DialogResult = DialogResult.OK) As Func(Of String)
+        Dim seen As String = Nothing
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 50}
+        Dim before As Integer = Application.OpenForms.Count
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Modal Then
+                                       seen = f.Text
+                                       For Each c As Control In f.Controls
+                                           seen &= " " & c.Text
+                                       Next
+                                       f.DialogResult = result
+                                       t.Stop()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return Function() seen
+    End Function
+End Module
