@@ -32,6 +32,24 @@ Friend Module TestSupport
     End Function
 
     ''' <summary>
+    ''' Makes a graph template for a loaded data source the way New Graph does, with the given
+    ''' columns chosen as series (what SelectSeries does on OK), and returns its index.
+    ''' </summary>
+    Friend Function MakeGraph(ByVal dsID As Integer, ByVal ParamArray colIDs() As Integer) As Integer
+        Dim ds As clsDataSource = DataSource(dsID)
+        Dim id As Integer = NewGraph(ds.ViewColStr, ds.AppTypeID)
+        SetGraphDefaults(id, ds.GraphXAxisColID, ds.GraphThemeColID)
+        ReDim Graph(id).SerThm(colIDs.GetUpperBound(0))
+        For i As Integer = 0 To colIDs.GetUpperBound(0)
+            Graph(id).SerThm(i) = New clsSerThm
+            AddTheme(Graph(id).SerThm(i), Graph(id).GraphType, ds.AppTypeID, -1, colIDs(i), i)
+        Next
+        SetYAxis(Graph(id))
+        RemoveUnusedYAxis(Graph(id))
+        Return id
+    End Function
+
+    ''' <summary>
     ''' Closes the next modal window (a MessageBox or dialog) that the code under test opens, and
     ''' returns a function that gives the text that window showed.
     ''' </summary>
