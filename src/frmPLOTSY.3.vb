@@ -43,7 +43,7 @@ Partial Public Class frmPLOTSY
             butThemes.Visible = CBool(Graph(lstGraphTemplate.SelectedIndex).defThemeColID <> -1)
         End If
         tscDeleteGraphTemplate.Enabled = CBool(lstGraphTemplate.SelectedIndex > -1)
-        tscDeleteGraphTemplate.Enabled = CBool(lstGraphTemplate.SelectedIndex > -1)
+        tscSaveGraphTemplate.Enabled = CBool(lstGraphTemplate.SelectedIndex > -1)
         tsmSaveGraphTemplate.Enabled = CBool(lstGraphTemplate.SelectedIndex > -1)
         mnuDataSource.Enabled = CBool(lstDataSource.SelectedIndex > -1)
         tsmPrintGraph.Enabled = EnableGraph
@@ -161,7 +161,9 @@ Partial Public Class frmPLOTSY
                         Case eFileTopic.layTable
                             CL.table = tmpPos
                         Case eFileTopic.layBorder
-                            ' Each border item appends one entry to the list emptied above.
+                            ' Each border item appends one entry to the list emptied above,
+                            ' keeping its item's index for the colour and line style.
+                            tmpPos.ItemID = ctr
                             ReDim Preserve CL.border(CL.border.GetUpperBound(0) + 1)
                             CL.border(CL.border.GetUpperBound(0)) = tmpPos
                         Case eFileTopic.layFooter

@@ -152,10 +152,10 @@ Partial Public Class frmPLOTSY
                                 ' must exist.
                                 If .SerThm(i).YAxisID + 1 <= .Axes.GetUpperBound(0) Then
                                     'make sure there is a value to scale by
-                                    If .Axes(.SerThm(i).YAxisID).calcScale = 0 Then Continue For
+                                    If .Axes(.SerThm(i).YAxisID + 1).calcScale = 0 Then Continue For
 
                                     'check that the y axis min and max dont cancel themselfs out
-                                    If .Axes(.SerThm(i).YAxisID).calcMax - .Axes(.SerThm(i).YAxisID).calcMin <= 0 Then Continue For
+                                    If .Axes(.SerThm(i).YAxisID + 1).calcMax - .Axes(.SerThm(i).YAxisID + 1).calcMin <= 0 Then Continue For
 
                                     'set the series pen
                                     SetPen(.SerThm(i).ColorID, .SerThm(i).LineTypeID, cmbOverlayMode.SelectedIndex, s, tp)

@@ -500,7 +500,7 @@ Partial Public Class frmPLOTSY
 
             'Recalc Screen Layouts
             CalcPageLayout(curLayoutID, 0, 0)
-            CalcGraphLayout(curLayoutID, glbGraphID, False)
+            CalcGraphLayout(curLayoutID, glbGraphID, chkGraphOnly.Checked)
             RefreshPagesVisible(False)
         End If
     End Sub

@@ -63,9 +63,9 @@ Partial Public Class frmPLOTSY
 			If Not pp.FileName.EndsWith(".grt") Then pp.FileName += ".grt"
 			Dim rawFilename As String = Path.GetFileName(pp.FileName)
 			Dim folderPath As String = Path.GetFullPath(pp.FileName)
-			' Cuts the file name plus four more characters off the full path. The result is stored
+			' Cuts the file name off the full path, leaving the folder with its trailing separator
 			' as the graph's Path.
-			folderPath = folderPath.Substring(0, folderPath.Length - rawFilename.Length - 4)
+			folderPath = folderPath.Substring(0, folderPath.Length - rawFilename.Length)
 			Graph(glbGraphID).FileName = rawFilename
 			Graph(glbGraphID).Path = folderPath
 			System.IO.File.WriteAllText(pp.FileName, modPLOTSY.txtGraphTemplate(Graph(glbGraphID)))

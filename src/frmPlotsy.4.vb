@@ -138,8 +138,8 @@ Partial Public Class frmPLOTSY
                         ' labels 20 px beyond the tick end.
                         t0 = CL.ay2.x - .TicSizeLeft
                         t1 = t0 + .TicSizeLeft + .TicSizeRight
-                        t0m0 = CL.ay2.x + .TicSizeLeft / 2
-                        t0m1 = t0m0 - .TicSizeLeft / 2 - .TicSizeRight / 2
+                        t0m0 = CL.ay2.x - .TicSizeLeft / 2
+                        t0m1 = t0m0 + .TicSizeLeft / 2 + .TicSizeRight / 2
                         txtY = t1 + 20
                 End Select
 
@@ -519,8 +519,8 @@ Partial Public Class frmPLOTSY
                             'clustered series has themed data
                             If SeriesIDClustered(i) <> -1 Then
                                 If (.SerThm(SeriesIDClustered(i)).YAxisID < 0) OrElse (.SerThm(SeriesIDClustered(i)).YAxisID + 1 > .Axes.GetUpperBound(0)) OrElse _
-                                    (.Axes(.SerThm(SeriesIDClustered(i)).YAxisID).calcScale = 0) OrElse _
-                                    (.Axes(.SerThm(SeriesIDClustered(i)).YAxisID).calcMax - .Axes(.SerThm(i).YAxisID).calcMin <= 0) Then
+                                    (.Axes(.SerThm(SeriesIDClustered(i)).YAxisID + 1).calcScale = 0) OrElse _
+                                    (.Axes(.SerThm(SeriesIDClustered(i)).YAxisID + 1).calcMax - .Axes(.SerThm(SeriesIDClustered(i)).YAxisID + 1).calcMin <= 0) Then
                                     'dont plot
                                     Continue For
                                 End If

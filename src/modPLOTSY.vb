@@ -759,7 +759,8 @@ Module modPLOTSY
     Friend pc(3) As typPic
 
     ''' <summary>
-    ''' Returns the index into DataSource, or -2 when the AppType file cannot be found.
+    ''' Returns the index into DataSource, -1 when the file cannot be read, or -2 when the AppType
+    ''' file cannot be found.
     ''' </summary>
     Friend Function LoadDataSource(ByVal path As String, ByVal Filename As String) As Integer
 
@@ -774,6 +775,12 @@ Module modPLOTSY
                 file = ReadAllLines(path & Filename)
                 Exit While
             Catch ex As Exception
+                ' A file still being written by another program gets a few more tries.
+                If tries >= 5 Then
+                    MessageBox.Show("The Data Source could not be read: " & path & Filename & vbCrLf & ex.Message)
+                    Return -1
+                End If
+                System.Threading.Thread.Sleep(200)
             End Try
         End While
 
@@ -795,7 +802,7 @@ Module modPLOTSY
         Dim typ As Integer
 
         For i = 0 To DataSource.GetUpperBound(0)
-            If DataSource(i).Filename = Filename And DataSource(i).Path = path Then
+            If DataSource(i).Filename = FixFilename(Filename.Remove(Filename.Length - 4, 4)) And DataSource(i).Path = path Then
                 CurSource = i
                 Exit For
             End If
@@ -810,6 +817,7 @@ Module modPLOTSY
 
             ReDim .RunInfo(-1)
             ReDim .ViewColumns(-1)
+            .Header = ""
             .ViewTitle = ""
             .ViewColStr = ""
             .curGraphTemplateID = -1
@@ -2272,7 +2280,8 @@ Module modPLOTSY
 #Region "Loading Graph Templates"
 
     ''' <summary>
-    ''' Returns 0 on success and colFileNotAvailable when the AppType file cannot be found.
+    ''' Returns the new template's index in Graph, or colFileNotAvailable when the AppType file
+    ''' cannot be found.
     ''' </summary>
     Friend Function LoadGraphTemplate(ByVal path As String, ByVal filename As String) As Integer
 
@@ -2285,8 +2294,10 @@ Module modPLOTSY
 
         ReDim Preserve Graph(Graph.GetUpperBound(0) + 1)
         Graph(Graph.GetUpperBound(0)) = New clsGraph
+        ' Loading the AppType below can auto-load more templates after this one.
+        Dim id As Integer = Graph.GetUpperBound(0)
 
-        With Graph(Graph.GetUpperBound(0))
+        With Graph(id)
             ' RecordID applies to files with no GraphType line.
             .GraphType = eGraphType.RecordID
             .Axes = New clsAxis() {}
@@ -2361,7 +2372,7 @@ Module modPLOTSY
                                         Case "AppType"
                                             .AppTypeID = LoadColumns(path, fld(1))
                                             If .AppTypeID < 0 Then
-                                                ReDim Preserve DataSource(DataSource.GetUpperBound(0) - 1)
+                                                ReDim Preserve Graph(Graph.GetUpperBound(0) - 1)
                                                 MessageBox.Show("AppType file could not be found: " & line)
                                                 Return eErrorCodes.colFileNotAvailable
                                             End If
@@ -2526,9 +2537,9 @@ Module modPLOTSY
         End If
 
         ' Turns the names read above into AppType, column and style indexes.
-        Call LookupGraphIDs(Graph.GetUpperBound(0))
+        Call LookupGraphIDs(id)
 
-        Return 0
+        Return id
 
     End Function
 #End Region
