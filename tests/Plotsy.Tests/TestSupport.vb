@@ -26,6 +26,16 @@ Friend Module TestSupport
         Return root
     End Function
 
+    ''' <summary>
+    ''' Shows the main window as the program does: its default instance, which modPLOTSY and the
+    ''' dialogs call. Call it before loading data, as at the program's start.
+    ''' </summary>
+    Friend Function MainWindow() As frmPLOTSY
+        Dim frm As frmPLOTSY = Plotsy.My.MyProject.Forms.frmPLOTSY
+        frm.Show()
+        Return frm
+    End Function
+
     ''' <summary>Loads the shipped example data source and returns its index.</summary>
     Friend Function LoadExample(ByVal root As String) As Integer
         Return LoadDataSource(root, "Growth-Plot1.tdt")
