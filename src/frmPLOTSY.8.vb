@@ -76,14 +76,14 @@ Partial Public Class frmPLOTSY
 	
 	Private Sub tscThemes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscThemes.Click, tsmThemes.Click, tsbThemes.Click, butThemes.Click
 		SelectThemeRow(Graph(glbGraphID))
-		RefreshPagesVisible(Nothing, eRedraw.graph)
+		RefreshPagesVisible(Nothing, eRedraw.All)
 	End Sub
 	
 	Private Sub tscSeries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscSeries.Click, tsmSeries.Click, butSeries.Click, tsbSeries.Click
 		SelectSeries(Graph(glbGraphID))
 		' The layout is recalculated before the refresh so the redraw uses it.
 		CalcGraphLayout(curLayoutID, glbGraphID, chkGraphOnly.Checked, eMode.screen)
-		RefreshPagesVisible(Nothing, eRedraw.graph)
+		RefreshPagesVisible(Nothing, eRedraw.All)
 	End Sub
 
 	Private Sub lstGraphTemplate_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstGraphTemplate.MouseDown

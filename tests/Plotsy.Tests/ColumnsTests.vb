@@ -1,0 +1,62 @@
+Imports Plotsy
+
+''' <summary>
+''' frmColumns is shown without ShowDialog (a modal dialog under Xvfb waits forever) and driven
+''' through its own controls, set up the way SelectSeries and SelectThemeRow set it up.
+''' </summary>
+Public Class ColumnsTests
+
+    Private Shared Function Names(ByVal lst As ListBox) As String()
+        Dim s As New List(Of String)
+        For Each item As Object In lst.Items
+            s.Add(lst.GetItemText(item))
+        Next
+        Return s.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ColumnModeMovesTwoColumnsOfAGroupAcrossInOrder()
+        Dim root As String = Fresh()
+        Dim ds As Integer = LoadExample(root)
+        Dim id As Integer = MakeGraph(ds, 1)
+        Using frm As New frmColumns
+            frm.SelMode = eSelMode.column
+            frm.colGraph = Graph(id)
+            frm.lstSelected.Items.Add(AppInfo(Graph(id).AppTypeID).Col(1))
+            frm.cmbGroup.DataSource = AppInfo(Graph(id).AppTypeID).ColGroup
+            frm.Show()
+            frm.cmbGroup.SelectedIndex = 1 ' Size 1-3, sorted: Height is already chosen
+            Assert.True(frm.chkSort.Checked)
+            Assert.Equal(New String() {"Diameter", "Volume"}, Names(frm.lstUnSelected))
+
+            frm.lstUnSelected.SelectedIndex = 1
+            frm.cmdAdd.PerformClick()
+            frm.lstUnSelected.SelectedIndex = 0
+            frm.cmdAdd.PerformClick()
+
+            Assert.Empty(frm.lstUnSelected.Items)
+            Dim ids As New List(Of Integer)
+            For Each item As Object In frm.lstSelected.Items
+                ids.Add(DirectCast(item, typCol).id)
+            Next
+            Assert.Equal(New Integer() {1, 3, 2}, ids.ToArray())
+            Assert.Equal(New String() {"Height", "Volume", "Diameter"}, Names(frm.lstSelected))
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ThemeModeListsTheLookupWordsNotYetChosen()
+        Dim root As String = Fresh()
+        Dim ds As Integer = LoadExample(root)
+        Dim id As Integer = MakeGraph(ds, 1)
+        Assert.Equal(4, Graph(id).defThemeColID)
+        Using frm As New frmColumns
+            frm.colGraph = Graph(id)
+            frm.SelMode = eSelMode.theme
+            frm.lstSelected.Items.Add("Pine")
+            frm.showTheme()
+            Assert.Equal(New String() {"Fir"}, Names(frm.lstUnSelected))
+        End Using
+    End Sub
+End Class
