@@ -1,5 +1,11 @@
-' SKELETON - replaced by the real form
+Option Strict On
+Option Explicit On
+
+''' <summary>
+''' A one-line text prompt for modPLOTSY.gInputBox, which sets the caption, the prompt in lblTitle
+''' and the starting text, and reads txtText back only after OK. OK and Cancel close the dialog
+''' through their DialogResult; Enter and Esc press them (AcceptButton and CancelButton).
+''' </summary>
 Public Class frmInput
-    Inherits System.Windows.Forms.Form
-    Friend txtText As New TextBox, lblTitle As New Label
+
 End Class

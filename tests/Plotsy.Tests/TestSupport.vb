@@ -21,6 +21,8 @@ Friend Module TestSupport
         pathUser = root : pathTemp = root : pathProg = root
         DataSource = {} : curDataSource = {} : Graph = {} : glbGraphID = -1
         AppInfo = {} : Colours = {} : Fonts = {} : LineStyle = {} : Layouts = {} : curLayoutID = -1
+        ' Closing a main window disposes its page bitmaps in pc but leaves them there for the next.
+        ReDim pc(3)
         LoadStyles(root, "style.txt")
         LoadLayout(root, "Standard.lay")
         Return root
@@ -61,21 +63,29 @@ Friend Module TestSupport
 
     ''' <summary>
     ''' Closes the next modal window (a MessageBox or dialog) that the code under test opens, and
-    ''' returns a function that gives the text that window showed.
+    ''' returns a function that gives the text that window showed. A setup, if given, runs on that
+    ''' window first (to set its controls, or to press its own button); the window is then closed
+    ''' with result. Windows already showing modally when it is called are passed over, so a setup
+    ''' can call it for the window that comes next.
     ''' </summary>
-    Friend Function CloseNextDialog(Optional ByVal result As DialogResult = DialogResult.OK) As Func(Of String)
+    Friend Function CloseNextDialog(Optional ByVal result As DialogResult = DialogResult.OK,
+                                    Optional ByVal setup As Action(Of Form) = Nothing) As Func(Of String)
         Dim seen As String = Nothing
         Dim t As New System.Windows.Forms.Timer With {.Interval = 50}
-        Dim before As Integer = Application.OpenForms.Count
+        Dim showing As New List(Of Form)
+        For Each f As Form In Application.OpenForms
+            If f.Modal AndAlso f.Visible Then showing.Add(f)
+        Next
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
-                                   If f.Modal Then
+                                   If f.Modal AndAlso Not showing.Contains(f) Then
                                        seen = f.Text
                                        For Each c As Control In f.Controls
                                            seen &= " " & c.Text
                                        Next
-                                       f.DialogResult = result
                                        t.Stop()
+                                       If setup IsNot Nothing Then setup(f)
+                                       f.DialogResult = result
                                        Exit For
                                    End If
                                Next
