@@ -41,10 +41,10 @@ Partial Public Class frmPLOTSY
         'open the dialog and load the file(s)
         If NWD.ShowDialog = Windows.Forms.DialogResult.OK Then
             For Each strName In NWD.FileNames
-                ' FileNames holds full paths, so the folder keeps its trailing backslash, e.g.
-                ' "C:\Data\a.gph" gives nChr 7, folder "C:\Data\" and name "a.gph"; with no
-                ' backslash nChr is -1, giving an empty folder and the whole name
-                nChr = strName.LastIndexOf("\"c) 'position of the last path separator, splitting the folder from the file name
+                ' FileNames holds full paths, so the folder keeps its trailing separator, e.g.
+                ' "C:\Data\a.gph" gives nChr 7, folder "C:\Data\" and name "a.gph". Mono's dialog
+                ' gives "/" paths, so either separator counts.
+                nChr = strName.LastIndexOfAny({"\"c, "/"c}) 'position of the last path separator, splitting the folder from the file name
                 'type selected will determine which parts must be loaded
                 intFileType = NWD.FilterIndex
                 'load one at a time the more specific files about a graph

@@ -256,9 +256,10 @@ Partial Public Class frmPLOTSY
 
             path = path.Trim()
             fname = path
-            temp = path.Split("\"c)
+            ' Under Mono the drop data holds "/" paths.
+            temp = path.Split("\"c, "/"c)
             fname = temp(temp.GetUpperBound(0))
-            ' The path keeps its trailing backslash once the file name is cut off.
+            ' The path keeps its trailing separator once the file name is cut off.
             path = path.Substring(0, path.Length - fname.Length)
 
             Dim dotPos As Integer = fname.LastIndexOf(".")
@@ -293,8 +294,8 @@ Partial Public Class frmPLOTSY
     Private Sub frmPLOTSY_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             ' Only file drops get an effect; other data leaves the effect at None and the drop is
-            ' refused.
-            e.Effect = DragDropEffects.Move
+            ' refused. Mono's X drops allow only Copy from an ordinary drag source.
+            e.Effect = If((e.AllowedEffect And DragDropEffects.Copy) <> 0, DragDropEffects.Copy, DragDropEffects.Move)
         End If
     End Sub
 
@@ -349,8 +350,7 @@ Partial Public Class frmPLOTSY
         pathUser = My.Computer.FileSystem.SpecialDirectories.MyDocuments
         pathProg = Application.StartupPath
 
-        ' Paths keep a trailing backslash because file names are appended directly and stripped
-        ' with Substring(path.Length).
+        ' Paths keep a trailing backslash because file names are appended directly.
         If Not pathTemp.EndsWith("\") Then pathTemp = pathTemp & "\"
         If Not pathUser.EndsWith("\") Then pathUser = pathUser & "\"
         If Not pathProg.EndsWith("\") Then pathProg = pathProg & "\"
@@ -381,19 +381,20 @@ Partial Public Class frmPLOTSY
             MessageBox.Show("Temp path wasn't created: " + pathTemp)
             Me.Close()
         End If
-        ' The watcher path is set only after the folder is known to exist.
-        watchTemp.Path = pathTemp
+        ' The watcher path is set only after the folder is known to exist. Mono's watcher raises
+        ' no events for a path written with "\", so it gets the full path in the system's form.
+        watchTemp.Path = Path.GetFullPath(pathTemp)
 
         If System.IO.File.Exists(pathProg + "style.txt") Then LoadStyles(pathProg, "style.txt")
         If Directory.Exists(pathProg) Then
             For Each fn As String In System.IO.Directory.GetFiles(pathProg, "*.lay")
-                LoadLayout(pathProg, fn.Substring(pathProg.Length))
+                LoadLayout(pathProg, Path.GetFileName(fn))
             Next
         End If
         If Directory.Exists(pathUser) Then
             ' User layouts load after those in the program folder.
             For Each fn As String In System.IO.Directory.GetFiles(pathUser, "*.lay")
-                LoadLayout(pathUser, fn.Substring(pathUser.Length))
+                LoadLayout(pathUser, Path.GetFileName(fn))
             Next
         End If
 
@@ -412,8 +413,9 @@ Partial Public Class frmPLOTSY
             id = -1
             For i = 0 To temp.GetUpperBound(0)
                 ' File names are reduced to bare names because AddTempFiles prefixes pathTemp
-                ' itself.
-                temp(i) = temp(i).Substring(pathTemp.Length)
+                ' itself. Under Mono GetFiles gives "folder\/name", so the name is cut at either
+                ' separator.
+                temp(i) = Path.GetFileName(temp(i))
             Next
             i = AddTempFiles(temp)
 

@@ -457,7 +457,7 @@ Partial Public Class frmPLOTSY
 
     ''' <summary>
     ''' Menu text has the form "N path" (see tsRecentFiles_DropDownOpening). Substring(2) drops the
-    ''' single digit and the space. The path is split at its last backslash. Example: "3 C:\a\b.gph"
+    ''' single digit and the space. The path is split at its last "\" or "/". Example: "3 C:\a\b.gph"
     ''' gives name "b.gph" and path "C:\a\", with the trailing backslash kept.
     ''' </summary>
     Private Sub RecentFile(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -471,7 +471,8 @@ Partial Public Class frmPLOTSY
             tmpName = ""
             tmpName = sender.ToString.Substring(2).Trim
             tmpPath = tmpName
-            tmpArray = tmpName.Split(CChar("\"))
+            ' Under Mono the registry holds "/" paths.
+            tmpArray = tmpName.Split("\"c, "/"c)
             tmpName = tmpArray(tmpArray.GetUpperBound(0))
             tmpPath = tmpPath.Substring(0, tmpPath.Length - tmpName.Length)
             tmpID = LoadDataSource(tmpPath, tmpName)
