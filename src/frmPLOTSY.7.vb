@@ -462,7 +462,7 @@ Partial Public Class frmPLOTSY
     ''' </summary>
     Private Sub RecentFile(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim tmpPath, tmpName As String
-        Dim tmpID As Integer
+        Dim tmpID, tmpGraphID As Integer
 
         ' Recent file was selected
         If sender.ToString.EndsWith(".gph") Then
@@ -479,8 +479,12 @@ Partial Public Class frmPLOTSY
             ' The template is loaded only when the data source loaded, which is signalled by a
             ' non-negative index.
             If tmpID >= 0 Then
-                DataSource(tmpID).curGraphTemplateID = LoadGraphTemplate(tmpPath, tmpName)
+                tmpGraphID = LoadGraphTemplate(tmpPath, tmpName)
+                DataSource(tmpID).curGraphTemplateID = tmpGraphID
                 RefreshDataSource(tmpID)
+                ' Re-binding the template list selects item 0, so the loaded template is selected
+                ' afterwards, as in tsOpenGraph_Click.
+                If tmpGraphID > -1 Then RefreshGraph(tmpGraphID)
             End If
         End If
     End Sub

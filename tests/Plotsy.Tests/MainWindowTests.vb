@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs of the main window that start from outside it: files handed in through the temp folder.
+''' Jobs of the main window that bring files in: the temp folder hand-off and Recent Files.
 ''' </summary>
 Public Class MainWindowTests
 
@@ -21,5 +21,27 @@ Public Class MainWindowTests
         Assert.Equal("Growth of Plot 1", frm.lstDataSource.GetItemText(frm.lstDataSource.Items(0)))
         frm.Close()
         File.Delete(pathTemp & "Growth.tcl")
+    End Sub
+
+    <Fact>
+    Public Sub RecentGraphIsDrawnWithItsOwnTemplate()
+        Dim root As String = Fresh()
+        Dim g As Integer = MakeGraph(LoadExample(root), 1, 2)
+        File.WriteAllText(root & "Saved.gph", txtGraphTemplate(Graph(g)) & vbCrLf & txtSaveDataSource(DataSource(0), Graph(g), True))
+        Fresh()
+        AddFileToRecent(root & "Saved.gph")
+        Dim frm As frmPLOTSY = MainWindow()
+
+        ' Chosen twice: the data source keeps its entry, and its template is loaded as entry 1.
+        For i As Integer = 1 To 2
+            frm.tsmRecentFiles.ShowDropDown()
+            frm.tsmRecentFiles.DropDownItems(0).PerformClick()
+        Next
+
+        Assert.Single(DataSource)
+        Assert.Equal(2, Graph.Length)
+        Assert.Equal(1, glbGraphID)
+        Assert.Equal(1, DataSource(0).curGraphTemplateID)
+        frm.Close()
     End Sub
 End Class
