@@ -178,10 +178,10 @@ Partial Public Class frmPLOTSY
             tmpCount += 1
         Next i
         ' With nothing selected, tmpCount stays at -1, so curDataSource becomes an empty array
-        ' before the exit below.
+        ' before the exit below, and the commands that need a data source are disabled.
         ReDim Preserve curDataSource(tmpCount)
 
-        If tmpCount = -1 Then Exit Sub
+        If tmpCount = -1 Then EnableButtons() : Exit Sub
         If DirectCast(lstDataSource.SelectedItem, clsDataSource).AppTypeID = -1 Then Exit Sub
         lstGraphTemplate.DataSource = Graph
         lstGraphTemplate.Refresh()

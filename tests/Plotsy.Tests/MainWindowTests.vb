@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs of the main window that bring files in: the temp folder hand-off and Recent Files.
+''' The main window's jobs, through its own controls and menu items.
 ''' </summary>
 Public Class MainWindowTests
 
@@ -42,6 +42,24 @@ Public Class MainWindowTests
         Assert.Equal(2, Graph.Length)
         Assert.Equal(1, glbGraphID)
         Assert.Equal(1, DataSource(0).curGraphTemplateID)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClearingTheSelectionDisablesTheDataSourceCommands()
+        Dim root As String = Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        MakeGraph(LoadExample(root), 1, 2)
+        frm.lstDataSource.DataSource = DataSource
+        frm.lstDataSource.SetSelected(0, True)
+        Assert.True(frm.tsmViewDataSource.Enabled)
+
+        ' What a right-click on empty space in the list does (lstDataSource_MouseDown).
+        frm.lstDataSource.SelectedIndices.Clear()
+        frm.lstDataSource.SelectedIndex = -1
+
+        Assert.False(frm.tsmViewDataSource.Enabled)
+        Assert.False(frm.tsmNewGraphType.Enabled)
         frm.Close()
     End Sub
 End Class
