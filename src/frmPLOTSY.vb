@@ -90,6 +90,8 @@ Partial Public Class frmPLOTSY
         InitializeComponent()
         ' Mono lays the content panel over the second tool strip row (the main menu) otherwise.
         ToolStripContainer1.TopToolStripPanel.AutoSize = False
+        ' Mono puts the tool strips into rows in TabIndex order: the menu row first, the toolbar below.
+        mnuToolStrip.TabIndex = mnuMain.TabIndex + 1
     End Sub
 
     'Form overrides dispose to clean up the component list.

@@ -62,4 +62,14 @@ Public Class MainWindowTests
         Assert.False(frm.tsmNewGraphType.Enabled)
         frm.Close()
     End Sub
+
+    <Fact>
+    Public Sub ToolbarRowLiesBelowTheMenuRow()
+        Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        Application.DoEvents()
+        Assert.True(frm.mnuToolStrip.Top >= frm.mnuMain.Bottom)
+        Assert.True(frm.ToolStripContainer1.ContentPanel.Top >= frm.mnuToolStrip.Bottom)
+        frm.Close()
+    End Sub
 End Class
