@@ -403,9 +403,19 @@ Partial Public Class frmEditTemplate
         If grpSeriesTheme.Visible Then
 
             For ID = 0 To lstSeries.SelectedIndices.Count - 1
-                edtGraph.SerThm(lstSeries.SelectedIndices(ID)).YColID = cmbYPos.SelectedIndex
+                With edtGraph.SerThm(lstSeries.SelectedIndices(ID))
+                    .YColID = cmbYPos.SelectedIndex
+                    ' The legend, the axis units and the template file read the name and units.
+                    .YColName = AppInfo(edtGraph.AppTypeID).Col(.YColID).name
+                    ' A series whose units change is put on a Y axis again by SetYAxis below.
+                    If .Units <> AppInfo(edtGraph.AppTypeID).Col(.YColID).units Then .YAxisID = -1
+                    .Units = AppInfo(edtGraph.AppTypeID).Col(.YColID).units
+                End With
             Next
+            SetYAxis(edtGraph)
+            RemoveUnusedYAxis(edtGraph)
             RefreshPagesVisible(True, eRedraw.All)
+            lstSeries.Refresh()
         End If
 
 
@@ -418,7 +428,10 @@ Partial Public Class frmEditTemplate
         If grpSeriesTheme.Visible Then
 
             For ID = 0 To lstSeries.SelectedIndices.Count - 1
-                edtGraph.SerThm(lstSeries.SelectedIndices(ID)).ThemeColID = cmbTheme.SelectedIndex
+                With edtGraph.SerThm(lstSeries.SelectedIndices(ID))
+                    .ThemeColID = cmbTheme.SelectedIndex
+                    .ThemeColName = AppInfo(edtGraph.AppTypeID).Col(.ThemeColID).name
+                End With
             Next
             RefreshPagesVisible(True, eRedraw.All)
         End If
