@@ -452,6 +452,10 @@ Partial Public Class frmPLOTSY
         lstDataSource.Refresh()
         If SelectID < 0 Then SelectID = -1
         If SelectID >= lstDataSource.Items.Count Then SelectID = lstDataSource.Items.Count - 1
+        ' Clearing the selection moves the list's binding position to 0, and a moved position
+        ' selects its item. The same array bound again keeps the old position, so it is set to 0
+        ' first and the clear leaves nothing selected.
+        lstDataSource.BindingContext(DataSource).Position = 0
         lstDataSource.SelectedIndices.Clear()
         lstDataSource.SelectedIndex = SelectID
         lstDataSource.Tag = ""

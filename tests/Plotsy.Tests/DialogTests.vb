@@ -32,6 +32,27 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub RenamingTheSecondSourceLeavesOnlyItSelected()
+        Dim root As String = Fresh()
+        File.Copy(root & "Growth-Plot1.tdt", root & "Growth-Plot2.tdt")
+        Dim frm As frmPLOTSY = MainWindow()
+        LoadDataSource(root, "Growth-Plot1.tdt")
+        LoadDataSource(root, "Growth-Plot2.tdt")
+        MakeGraph(0, 1, 2)
+        frm.lstDataSource.DataSource = DataSource
+        frm.lstDataSource.SetSelected(1, True)
+        frm.lstDataSource.SetSelected(0, False)
+
+        CloseNextDialog(DialogResult.OK, Sub(f) DirectCast(f, frmInput).txtText.Text = "South plot")
+        frm.tscRenameDataSourceDescription.PerformClick()
+
+        Assert.Equal(New Integer() {1}, frm.lstDataSource.SelectedIndices.Cast(Of Integer)().ToArray())
+        Assert.Single(curDataSource)
+        Assert.Equal("South plot", curDataSource(0).ToString())
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ExportAsciiWritesCommaTextWithHeaders()
         Dim root As String = Fresh()
         Dim id As Integer = LoadExample(root)
