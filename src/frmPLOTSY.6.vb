@@ -208,7 +208,6 @@ Partial Public Class frmPLOTSY
         offsetX = 0
         offsetY = 0
         ev.Graphics.ResetTransform()
-        ev.Graphics.PageScale = 0.1F
         ' Printing shifts the origin back by the hard margins because the printer origin sits at
         ' the printable area. Preview draws from the page corner, so it keeps offset 0.
         If Not docPrint.PrintController.IsPreview Then
@@ -218,8 +217,10 @@ Partial Public Class frmPLOTSY
         End If
         'Calc PageLayout for this print job
         CalcPageLayout(curLayoutID, offsetX, offsetY)
-        ' Lays the graph out in printer mode for this page.
-        CalcGraphLayout(curLayoutID, glbGraphID, False, eMode.printer)
+        ' Printer graphics count in hundredths of an inch, so the graph is laid out as for EMF:
+        ' RefreshCurrentPage scales the thousandths of the layout by 1 / CL.scale. Mono ignores
+        ' Graphics.PageScale on printer and preview graphics, so that is not used.
+        CalcGraphLayout(curLayoutID, glbGraphID, False, eMode.emf)
         ' glbCurPage starts at -1 before each print job, so the first page draws source 0.
         glbCurPage += 1
         If glbCurPage <= curDataSource.GetUpperBound(0) Then
@@ -500,6 +501,9 @@ Partial Public Class frmPLOTSY
                 ' The handler is attached only for this job and removed afterwards, so repeated
                 ' prints do not stack handlers.
                 AddHandler .PrintPage, AddressOf Me.pd_PrintPage
+                ' Mono's print preview leaves its own controller on the document; a fresh one
+                ' sends this job to the printer.
+                .PrintController = New StandardPrintController
                 .Print()
             End With
             RemoveHandler docPrint.PrintPage, AddressOf Me.pd_PrintPage
@@ -516,6 +520,9 @@ Partial Public Class frmPLOTSY
         With docPrint
             .DocumentName = "PLOTSY"
             AddHandler .PrintPage, AddressOf Me.pd_PrintPage
+            ' Under Mono a Print leaves its controller on the document, which would print the
+            ' preview; a fresh one lets the preview put its own in place.
+            .PrintController = New StandardPrintController
         End With
         diaPrintPreview.ShowDialog()
         RemoveHandler docPrint.PrintPage, AddressOf Me.pd_PrintPage

@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.Drawing.Printing
 
 ''' <summary>
@@ -19,18 +20,50 @@ Public Class PrintTests
         frm.lstDataSource.SetSelected(1, True)
         Assert.Equal(2, curDataSource.Length)
 
-        Dim pages As Integer = 0
-        AddHandler frm.docPrint.PrintPage, Sub() pages += 1
-        frm.docPrint.PrintController = New PreviewPrintController
-        CloseNextDialog()
-        frm.tsmPrintGraph.PerformClick()
-        Assert.Equal(2, pages)
-
-        pages = 0
+        ' Print Preview shows the whole page: the graph reaches the lower right quarter of the
+        ' page (the white area of the preview), not only its top left corner. Overlaid, all
+        ' sources are on that one page.
         frm.optOverlay.Checked = True
+        Dim shown As Bitmap = Nothing
+        CloseNextDialog(DialogResult.OK,
+            Sub(f)
+                Dim ctl As PrintPreviewControl = DirectCast(f, PrintPreviewDialog).PrintPreviewControl
+                shown = New Bitmap(ctl.Width, ctl.Height)
+                ctl.DrawToBitmap(shown, New Rectangle(0, 0, ctl.Width, ctl.Height))
+            End Sub)
+        frm.tsmPrintPreview.PerformClick()
+        Dim white As New List(Of Point)
+        For x As Integer = 0 To shown.Width - 1
+            For y As Integer = 0 To shown.Height - 1
+                If shown.GetPixel(x, y).ToArgb() = Color.White.ToArgb() Then white.Add(New Point(x, y))
+            Next
+        Next
+        Dim right As Integer = white.Max(Function(p) p.X), bottom As Integer = white.Max(Function(p) p.Y)
+        Dim drawn As Boolean = False
+        For x As Integer = (white.Min(Function(p) p.X) + right) \ 2 To right
+            For y As Integer = (white.Min(Function(p) p.Y) + bottom) \ 2 To bottom
+                If shown.GetPixel(x, y).ToArgb() <> Color.White.ToArgb() Then drawn = True
+            Next
+        Next
+        Assert.True(drawn)
+
+        ' A print after the preview goes to the printer, not into the preview.
+        Dim pages As Integer = 0
+        Dim previewed As Boolean = True
+        AddHandler frm.docPrint.PrintPage, Sub()
+                                               pages += 1
+                                               previewed = frm.docPrint.PrintController.IsPreview
+                                           End Sub
         CloseNextDialog()
         frm.tsmPrintGraph.PerformClick()
         Assert.Equal(1, pages)
+        Assert.False(previewed)
+
+        pages = 0
+        frm.optSingle.Checked = True
+        CloseNextDialog()
+        frm.tsmPrintGraph.PerformClick()
+        Assert.Equal(2, pages)
         frm.Close()
     End Sub
 End Class
