@@ -1,8 +1,8 @@
 Imports Plotsy
 
 ''' <summary>
-''' frmColumns is shown without ShowDialog (a modal dialog under Xvfb waits forever) and driven
-''' through its own controls, set up the way SelectSeries and SelectThemeRow set it up.
+''' frmColumns driven through its own controls: shown without ShowDialog and set up the way
+''' SelectSeries and SelectThemeRow set it up, or opened by them and answered by CloseNextDialog.
 ''' </summary>
 Public Class ColumnsTests
 
@@ -58,5 +58,30 @@ Public Class ColumnsTests
             frm.showTheme()
             Assert.Equal(New String() {"Fir"}, Names(frm.lstUnSelected))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectThemeRowMakesAThemeSeriesPerChosenWord()
+        Dim ds As Integer = LoadExample(Fresh())
+        glbGraphID = MakeGraph(ds, 1)
+        ' Pine, then Fir, moved across in the dialog as a user does.
+        CloseNextDialog(DialogResult.OK,
+            Sub(f)
+                With DirectCast(f, frmColumns)
+                    .lstUnSelected.SelectedItem = "Pine"
+                    .cmdAdd.PerformClick()
+                    .lstUnSelected.SelectedItem = "Fir"
+                    .cmdAdd.PerformClick()
+                End With
+            End Sub)
+
+        SelectThemeRow(Graph(glbGraphID))
+
+        With Graph(glbGraphID)
+            Assert.Equal(3, .SerThm.Length)
+            Assert.Equal(-1, .SerThm(0).ThemeColID)
+            Assert.Equal(New String() {"Pine", "Fir"}, { .SerThm(1).ThemeString, .SerThm(2).ThemeString})
+            Assert.All(.SerThm.Skip(1), Sub(s) Assert.Equal(4, s.ThemeColID))
+        End With
     End Sub
 End Class

@@ -126,4 +126,41 @@ Public Class LoadingTests
         Assert.NotNull(shown())
         Assert.Empty(DataSource)
     End Sub
+
+    <Fact>
+    Public Sub GraphFileOpensAsOneDataSourceAndItsTemplate()
+        Dim root As String = FreshWithSavedGraph("Plot.gph", 1, 3)
+
+        ' As tsOpenGraph_Click opens a .gph: the data source, then the template from the same file.
+        Dim ds As Integer = LoadDataSource(root, "Plot.gph")
+        Dim id As Integer = LoadGraphTemplate(root, "Plot.gph")
+
+        Assert.Same(DataSource(ds), Assert.Single(DataSource))
+        Assert.Same(Graph(id), Assert.Single(Graph))
+        Assert.Equal("Plot", Graph(id).Name)
+        Assert.Equal(DataSource(ds).AppTypeID, Graph(id).AppTypeID)
+        Assert.Equal(New Integer() {1, 3}, Graph(id).SerThm.Select(Function(s) s.YColID).ToArray())
+        ' The file holds the graph's columns only: Age (X), Height and Volume.
+        Assert.Equal(New Integer() {10, 10, 0, 10, 0}, DataSource(ds).ColImported)
+        Assert.Equal(19.6, DataSource(ds).Data(1, 3), 3)
+        Assert.Equal(300.0, DataSource(ds).Data(3, 3))
+    End Sub
+
+    <Fact>
+    Public Sub AutoLoadTemplateComesWithTheFirstDataSourceOfItsAppType()
+        Dim root As String = FreshWithSavedGraph("AutoLoad/Growth/Heights.grt", 1)
+        ' Fresh puts the program and temp folders in root as well: here only the user folder has it.
+        pathProg = root & "prog/" : pathTemp = pathProg
+        File.Copy(root & "Growth-Plot1.tdt", root & "Growth-Plot2.tdt")
+        Assert.Empty(Graph)
+
+        Dim ds As Integer = LoadExample(root)
+
+        Dim auto As clsGraph = Assert.Single(Graph)
+        Assert.Equal("Heights", auto.Name)
+        Assert.Equal(DataSource(ds).AppTypeID, auto.AppTypeID)
+        Assert.Equal(1, Assert.Single(auto.SerThm).YColID)
+        LoadDataSource(root, "Growth-Plot2.tdt")
+        Assert.Single(Graph)
+    End Sub
 End Class

@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -19,6 +20,9 @@ Friend Module TestSupport
             File.Copy(Path.Combine(bin, f), root & f)
         Next
         pathUser = root : pathTemp = root : pathProg = root
+        ' The main window's start and close would open and delete the .tdt files in the temp
+        ' folder it picks (/tmp/Plotsy), where other Plotsy runs on the machine hand files over.
+        OnLoadOpenFiles = False : OnLoadDeleteTemp = False : OnExitDeleteTemp = False
         DataSource = {} : curDataSource = {} : Graph = {} : glbGraphID = -1
         AppInfo = {} : Colours = {} : Fonts = {} : LineStyle = {} : Layouts = {} : curLayoutID = -1
         ' Closing a main window disposes its page bitmaps in pc but leaves them there for the next.
@@ -36,6 +40,35 @@ Friend Module TestSupport
         Dim frm As frmPLOTSY = Plotsy.My.MyProject.Forms.frmPLOTSY
         frm.Show()
         Return frm
+    End Function
+
+    ''' <summary>
+    ''' Lists the loaded data sources on the main window and selects the given ones, as clicks in
+    ''' the list do: the selection draws the page.
+    ''' </summary>
+    Friend Sub SelectSources(ByVal frm As frmPLOTSY, ByVal ParamArray ids() As Integer)
+        frm.lstDataSource.DataSource = DataSource
+        For Each id As Integer In ids
+            frm.lstDataSource.SetSelected(id, True)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The colours (ARGB) on the main window's picture inside the plot area (CL.drw) of screen
+    ''' page i; none when that page is not shown.
+    ''' </summary>
+    Friend Function PlotColours(ByVal frm As frmPLOTSY, ByVal page As Integer) As HashSet(Of Integer)
+        Dim seen As New HashSet(Of Integer)
+        If Not pc(page).Visible Then Return seen
+        Dim bmp As Bitmap = DirectCast(frm.picGraph.Image, Bitmap)
+        Dim x0 As Integer = pc(page).Left + CInt(CL.drw.x / CL.scale)
+        Dim y0 As Integer = pc(page).Top + CInt(CL.drw.y / CL.scale)
+        For x As Integer = x0 To x0 + CInt(CL.drw.wd / CL.scale) - 1
+            For y As Integer = y0 To y0 + CInt(CL.drw.ht / CL.scale) - 1
+                seen.Add(bmp.GetPixel(x, y).ToArgb())
+            Next
+        Next
+        Return seen
     End Function
 
     ''' <summary>Loads the shipped example data source and returns its index.</summary>
@@ -59,6 +92,25 @@ Friend Module TestSupport
         SetYAxis(Graph(id))
         RemoveUnusedYAxis(Graph(id))
         Return id
+    End Function
+
+    ''' <summary>
+    ''' Starts afresh with one file, name (a path under the new folder), as the program saves it: a
+    ''' template of the example, named after the file, with the given columns as series, and for a
+    ''' .gph the data source after it as Save Graph writes it (the graph's columns only). Returns
+    ''' the new folder; the lists are empty again.
+    ''' </summary>
+    Friend Function FreshWithSavedGraph(ByVal name As String, ByVal ParamArray colIDs() As Integer) As String
+        Dim root As String = Fresh()
+        Dim ds As Integer = LoadExample(root)
+        Dim g As Integer = MakeGraph(ds, colIDs)
+        Graph(g).Name = Path.GetFileNameWithoutExtension(name)
+        Dim text As String = txtGraphTemplate(Graph(g))
+        If name.EndsWith(".gph") Then text &= vbCrLf & txtSaveDataSource(DataSource(ds), Graph(g), True)
+        root = Fresh()
+        Directory.CreateDirectory(Path.GetDirectoryName(root & name))
+        File.WriteAllText(root & name, text)
+        Return root
     End Function
 
     ''' <summary>

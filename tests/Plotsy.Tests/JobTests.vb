@@ -1,0 +1,141 @@
+Imports System.Drawing
+Imports System.Drawing.Imaging
+
+''' <summary>
+''' The main window's jobs through its own lists, menu items and buttons, on its default instance.
+''' Every modal window is answered by CloseNextDialog.
+''' </summary>
+Public Class JobTests
+
+    Private Shared Function Argb(ByVal colourName As String) As Integer
+        Return Colours(LookupColourID(colourName)).colour.ToArgb()
+    End Function
+
+    <Fact>
+    Public Sub SelectingASourceDrawsItsGraphOnThePage()
+        Dim root As String = Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        Dim ds As Integer = LoadExample(root)
+        MakeGraph(ds, 1, 2)
+
+        SelectSources(frm, ds)
+
+        Dim drawn As HashSet(Of Integer) = PlotColours(frm, 0)
+        Assert.Contains(Argb("Line1"), drawn)
+        Assert.Contains(Argb("Line2"), drawn)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FourShowsFourPagesAndOverlayDrawsEverySourceOnOne()
+        Dim root As String = Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        Dim text As String = File.ReadAllText(root & "Growth-Plot1.tdt")
+        Dim ids(3) As Integer
+        For k As Integer = 0 To 3
+            ' The plots differ in their last Fir height, so each source's line shows.
+            Dim name As String = "Growth-Plot" & k & "a.tdt"
+            File.WriteAllText(root & name, text.Replace("50" & vbTab & "23.0", "50" & vbTab & (23 - 5 * k)))
+            ids(k) = LoadDataSource(root, name)
+        Next
+        MakeGraph(ids(0), 1)
+        SelectSources(frm, ids)
+
+        frm.optFour.Checked = True
+        ' The pages are small: their thin lines are blended, but only the series are in colour.
+        For page As Integer = 0 To 3
+            Assert.Contains(PlotColours(frm, page), Function(c) Color.FromArgb(c).GetSaturation() > 0.2)
+        Next
+
+        ' Overlay by colours: source k is drawn in Line(k + 1).
+        frm.optOverlay.Checked = True
+        frm.cmbOverlayMode.SelectedIndex = 1
+        Dim drawn As HashSet(Of Integer) = PlotColours(frm, 0)
+        For k As Integer = 1 To 4
+            Assert.Contains(Argb("Line" & k), drawn)
+        Next
+        Assert.Empty(PlotColours(frm, 1))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DeleteGraphTemplateRemovesItFromTheSourcesThatUsedIt()
+        Dim root As String = Fresh()
+        File.Copy(root & "Growth-Plot1.tdt", root & "Growth-Plot2.tdt")
+        Dim frm As frmPLOTSY = MainWindow()
+        Dim a As Integer = LoadExample(root)
+        Dim b As Integer = LoadDataSource(root, "Growth-Plot2.tdt")
+        Dim kept As Integer = MakeGraph(a, 1)
+        Graph(kept).Name = "Kept"
+        MakeGraph(a, 2)
+        ' Both sources take the second template; then only the first stays selected.
+        SelectSources(frm, a, b)
+        frm.lstGraphTemplate.SelectedIndex = 1
+        frm.lstDataSource.SetSelected(b, False)
+        Assert.Equal(1, DataSource(b).curGraphTemplateID)
+
+        frm.tscDeleteGraphTemplate.PerformClick()
+
+        Assert.Equal("Kept", Assert.Single(Graph).Name)
+        Assert.Equal(1, frm.lstGraphTemplate.Items.Count)
+        Assert.Equal(-1, DataSource(b).curGraphTemplateID)
+        Assert.Equal(0, DataSource(a).curGraphTemplateID)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RecentFilesListTheNewestFirstAndEachFileOnce()
+        Fresh()
+        ' A registry key of the test's own: the program's key holds the user's list.
+        Dim userKey As String = PlotsyCurUserKey
+        PlotsyCurUserKey = "Software\Plotsy test " & Guid.NewGuid().ToString("N")
+        Dim frm As frmPLOTSY = MainWindow()
+        Try
+            For Each name As String In New String() {"/g/a.gph", "/g/b.gph", "/g/c.gph", "/g/b.gph"}
+                AddFileToRecent(name)
+            Next
+
+            frm.tsmRecentFiles.ShowDropDown()
+
+            Dim items As IEnumerable(Of String) = frm.tsmRecentFiles.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text)
+            Assert.Equal(New String() {"1 /g/b.gph", "2 /g/c.gph", "3 /g/a.gph"}, items.ToArray())
+            frm.tsmRecentFiles.HideDropDown()
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(PlotsyCurUserKey)
+            PlotsyCurUserKey = userKey
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExportGraphWritesEachImageFormatOffered()
+        Dim root As String = Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        Dim ds As Integer = LoadExample(root)
+        MakeGraph(ds, 1, 2)
+        SelectSources(frm, ds)
+        Dim formats As New Dictionary(Of String, ImageFormat) From {
+            {"BMP", ImageFormat.Bmp}, {"PNG", ImageFormat.Png}, {"GIF", ImageFormat.Gif},
+            {"JPG", ImageFormat.Jpeg}, {"TIF", ImageFormat.Tiff}}
+
+        For Each format As KeyValuePair(Of String, ImageFormat) In formats
+            ' The save dialog (a Form under Mono): the type chosen in its type box, the name
+            ' typed, Save pressed. The dialog adds the type's extension.
+            CloseNextDialog(DialogResult.OK,
+                Sub(sd)
+                    Dim boxes As IEnumerable(Of ComboBox) = sd.Controls.OfType(Of ComboBox)()
+                    With boxes.First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDownList)
+                        .SelectedItem = .Items.Cast(Of Object)().First(Function(t) t.ToString().EndsWith("(" & format.Key & ")"))
+                    End With
+                    boxes.First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = root & "page"
+                    sd.AcceptButton.PerformClick()
+                End Sub)
+            frm.tsmExportGraph.PerformClick()
+
+            Using img As Image = Image.FromFile(root & "page." & format.Key.ToLower())
+                Assert.Equal(format.Value.Guid, img.RawFormat.Guid)
+            End Using
+        Next
+        frm.Close()
+    End Sub
+End Class
