@@ -3123,9 +3123,9 @@ Module modPLOTSY
         For j = 0 To filt.GetUpperBound(0)
             If Directory.Exists(filt(j)) Then
                 For Each s In Directory.GetFiles(filt(j), "*.grt")
-                    ' The folder ends in "\", so cutting its length off the full path leaves just
-                    ' the file name.
-                    LoadGraphTemplate(filt(j), s.Substring(filt(j).Length))
+                    ' Just the file name: under Mono GetFiles gives "folder\/name", so it is cut at
+                    ' either separator.
+                    LoadGraphTemplate(filt(j), Path.GetFileName(s))
                     AutoLoadGraphTemplates += 1
                 Next
             End If

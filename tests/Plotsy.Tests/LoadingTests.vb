@@ -158,6 +158,7 @@ Public Class LoadingTests
 
         Dim auto As clsGraph = Assert.Single(Graph)
         Assert.Equal("Heights", auto.Name)
+        Assert.Equal("Heights.grt", auto.FileName)
         Assert.Equal(DataSource(ds).AppTypeID, auto.AppTypeID)
         Assert.Equal(1, Assert.Single(auto.SerThm).YColID)
         LoadDataSource(root, "Growth-Plot2.tdt")
