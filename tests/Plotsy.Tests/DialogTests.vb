@@ -10,8 +10,7 @@ Public Class DialogTests
         Dim frm As frmPLOTSY = MainWindow()
         Dim id As Integer = LoadExample(root)
         MakeGraph(id, 1, 2)
-        frm.lstDataSource.DataSource = DataSource
-        frm.lstDataSource.SetSelected(id, True)
+        SelectSources(frm, id)
 
         ' The data source's context menu, Rename: frmInput shows the current name; OK takes the
         ' typed one into the list and the window title.
@@ -33,14 +32,9 @@ Public Class DialogTests
 
     <Fact>
     Public Sub RenamingTheSecondSourceLeavesOnlyItSelected()
-        Dim root As String = Fresh()
-        File.Copy(root & "Growth-Plot1.tdt", root & "Growth-Plot2.tdt")
-        Dim frm As frmPLOTSY = MainWindow()
-        LoadDataSource(root, "Growth-Plot1.tdt")
-        LoadDataSource(root, "Growth-Plot2.tdt")
+        Dim frm As frmPLOTSY = MainWindowWithTwoSources()
         MakeGraph(0, 1, 2)
-        frm.lstDataSource.DataSource = DataSource
-        frm.lstDataSource.SetSelected(1, True)
+        SelectSources(frm, 1)
         frm.lstDataSource.SetSelected(0, False)
 
         CloseNextDialog(DialogResult.OK, Sub(f) DirectCast(f, frmInput).txtText.Text = "South plot")

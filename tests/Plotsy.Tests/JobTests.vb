@@ -60,11 +60,8 @@ Public Class JobTests
 
     <Fact>
     Public Sub DeleteGraphTemplateRemovesItFromTheSourcesThatUsedIt()
-        Dim root As String = Fresh()
-        File.Copy(root & "Growth-Plot1.tdt", root & "Growth-Plot2.tdt")
-        Dim frm As frmPLOTSY = MainWindow()
-        Dim a As Integer = LoadExample(root)
-        Dim b As Integer = LoadDataSource(root, "Growth-Plot2.tdt")
+        Dim frm As frmPLOTSY = MainWindowWithTwoSources()
+        Dim a As Integer = 0, b As Integer = 1
         Dim kept As Integer = MakeGraph(a, 1)
         Graph(kept).Name = "Kept"
         MakeGraph(a, 2)
@@ -86,25 +83,17 @@ Public Class JobTests
     <Fact>
     Public Sub RecentFilesListTheNewestFirstAndEachFileOnce()
         Fresh()
-        ' A registry key of the test's own: the program's key holds the user's list.
-        Dim userKey As String = PlotsyCurUserKey
-        PlotsyCurUserKey = "Software\Plotsy test " & Guid.NewGuid().ToString("N")
         Dim frm As frmPLOTSY = MainWindow()
-        Try
-            For Each name As String In New String() {"/g/a.gph", "/g/b.gph", "/g/c.gph", "/g/b.gph"}
-                AddFileToRecent(name)
-            Next
+        For Each name As String In New String() {"/g/a.gph", "/g/b.gph", "/g/c.gph", "/g/b.gph"}
+            AddFileToRecent(name)
+        Next
 
-            frm.tsmRecentFiles.ShowDropDown()
+        frm.tsmRecentFiles.ShowDropDown()
 
-            Dim items As IEnumerable(Of String) = frm.tsmRecentFiles.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text)
-            Assert.Equal(New String() {"1 /g/b.gph", "2 /g/c.gph", "3 /g/a.gph"}, items.ToArray())
-            frm.tsmRecentFiles.HideDropDown()
-        Finally
-            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(PlotsyCurUserKey)
-            PlotsyCurUserKey = userKey
-            frm.Close()
-        End Try
+        Dim items As IEnumerable(Of String) = frm.tsmRecentFiles.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text)
+        Assert.Equal(New String() {"1 /g/b.gph", "2 /g/c.gph", "3 /g/a.gph"}, items.ToArray())
+        frm.tsmRecentFiles.HideDropDown()
+        frm.Close()
     End Sub
 
     <Fact>
@@ -136,6 +125,73 @@ Public Class JobTests
                 Assert.Equal(format.Value.Guid, img.RawFormat.Guid)
             End Using
         Next
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TdtWrittenIntoTheTempFolderWhileRunningIsListed()
+        Dim root As String = Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        ' The window's load points pathTemp at the real temp folder and watches it.
+        File.Copy(root & "Growth.tcl", pathTemp & "Growth.tcl", True)
+        CloseNextDialog(DialogResult.Cancel)
+        Dim handed As String = pathTemp & "Growth-" & Guid.NewGuid().ToString("N") & ".tdt"
+        File.Copy(root & "Growth-Plot1.tdt", handed)
+
+        Dim until As Date = Now.AddSeconds(5)
+        While frm.lstDataSource.Items.Count = 0 AndAlso Now < until
+            Application.DoEvents()
+        End While
+
+        Assert.Equal("Growth of Plot 1", frm.lstDataSource.GetItemText(Assert.Single(frm.lstDataSource.Items)))
+        frm.Close()
+        File.Delete(pathTemp & "Growth.tcl")
+        File.Delete(handed)
+    End Sub
+
+    <Fact>
+    Public Sub RecentGraphIsDrawnWithItsOwnTemplate()
+        Dim root As String = FreshWithSavedGraph("Saved.gph", 1, 2)
+        AddFileToRecent(root & "Saved.gph")
+        Dim frm As frmPLOTSY = MainWindow()
+
+        ' Chosen twice: the data source keeps its entry, and its template is loaded as entry 1.
+        For i As Integer = 1 To 2
+            frm.tsmRecentFiles.ShowDropDown()
+            frm.tsmRecentFiles.DropDownItems(0).PerformClick()
+        Next
+
+        Assert.Single(DataSource)
+        Assert.Equal(2, Graph.Length)
+        Assert.Equal(1, glbGraphID)
+        Assert.Equal(1, DataSource(0).curGraphTemplateID)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClearingTheSelectionDisablesTheDataSourceCommands()
+        Dim root As String = Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        MakeGraph(LoadExample(root), 1, 2)
+        SelectSources(frm, 0)
+        Assert.True(frm.tsmViewDataSource.Enabled)
+
+        ' What a right-click on empty space in the list does (lstDataSource_MouseDown).
+        frm.lstDataSource.SelectedIndices.Clear()
+        frm.lstDataSource.SelectedIndex = -1
+
+        Assert.False(frm.tsmViewDataSource.Enabled)
+        Assert.False(frm.tsmNewGraphType.Enabled)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ToolbarRowLiesBelowTheMenuRow()
+        Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        Application.DoEvents()
+        Assert.True(frm.mnuToolStrip.Top >= frm.mnuMain.Bottom)
+        Assert.True(frm.ToolStripContainer1.ContentPanel.Top >= frm.mnuToolStrip.Bottom)
         frm.Close()
     End Sub
 End Class

@@ -9,15 +9,9 @@ Public Class PrintTests
 
     <Fact>
     Public Sub PrintsOnePagePerSelectedSourceAndOneWhenOverlaid()
-        Dim root As String = Fresh()
-        File.Copy(root & "Growth-Plot1.tdt", root & "Growth-Plot2.tdt")
-        Dim frm As frmPLOTSY = MainWindow()
-        LoadDataSource(root, "Growth-Plot1.tdt")
-        LoadDataSource(root, "Growth-Plot2.tdt")
+        Dim frm As frmPLOTSY = MainWindowWithTwoSources()
         MakeGraph(0, 1, 2)
-        frm.lstDataSource.DataSource = DataSource
-        frm.lstDataSource.SetSelected(0, True)
-        frm.lstDataSource.SetSelected(1, True)
+        SelectSources(frm, 0, 1)
         Assert.Equal(2, curDataSource.Length)
 
         ' Print Preview shows the whole page: the graph reaches the lower right quarter of the

@@ -23,6 +23,10 @@ Friend Module TestSupport
         ' The main window's start and close would open and delete the .tdt files in the temp
         ' folder it picks (/tmp/Plotsy), where other Plotsy runs on the machine hand files over.
         OnLoadOpenFiles = False : OnLoadDeleteTemp = False : OnExitDeleteTemp = False
+        ' The recent list starts empty, under a key of the tests' own: the program's key holds the
+        ' user's list.
+        PlotsyCurUserKey = "Software\Plotsy tests"
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(PlotsyCurUserKey, False)
         DataSource = {} : curDataSource = {} : Graph = {} : glbGraphID = -1
         AppInfo = {} : Colours = {} : Fonts = {} : LineStyle = {} : Layouts = {} : curLayoutID = -1
         ' Closing a main window disposes its page bitmaps in pc but leaves them there for the next.
@@ -69,6 +73,19 @@ Friend Module TestSupport
             Next
         Next
         Return seen
+    End Function
+
+    ''' <summary>
+    ''' Starts afresh with the main window shown and two data sources loaded: the example and a
+    ''' copy of it, Growth-Plot2.tdt.
+    ''' </summary>
+    Friend Function MainWindowWithTwoSources() As frmPLOTSY
+        Dim root As String = Fresh()
+        File.Copy(root & "Growth-Plot1.tdt", root & "Growth-Plot2.tdt")
+        Dim frm As frmPLOTSY = MainWindow()
+        LoadExample(root)
+        LoadDataSource(root, "Growth-Plot2.tdt")
+        Return frm
     End Function
 
     ''' <summary>Loads the shipped example data source and returns its index.</summary>
