@@ -194,4 +194,55 @@ Public Class JobTests
         Assert.True(frm.ToolStripContainer1.ContentPanel.Top >= frm.mnuToolStrip.Bottom)
         frm.Close()
     End Sub
+
+    <Fact>
+    Public Sub DroppedGraphFileIsLoadedAndOtherFilesAreReported()
+        Dim root As String = FreshWithSavedGraph("Saved.gph", 1, 2)
+        Dim frm As frmPLOTSY = MainWindow()
+        Dim raise = Sub(handler As String, args As DragEventArgs)
+                        GetType(Control).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {args})
+                    End Sub
+        Dim drop = Function(name As String) New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {root & name}),
+                                                             0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
+
+        Dim shown As Func(Of String) = CloseNextDialog()
+        raise("OnDragDrop", drop("notes.txt"))
+        Assert.NotNull(shown())
+        Assert.Empty(DataSource)
+
+        Dim e As DragEventArgs = drop("Saved.gph")
+        raise("OnDragOver", e)
+        Assert.Equal(DragDropEffects.Copy, e.Effect)
+        raise("OnDragDrop", e)
+        Assert.Equal(0, Assert.Single(frm.lstDataSource.SelectedIndices))
+        Assert.Equal("Saved", Graph(DataSource(0).curGraphTemplateID).Name)
+        Assert.Contains(Argb("Line2"), PlotColours(frm, 0))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PageSetupPortraitLaysTheScreenPageOutUpright()
+        Dim root As String = Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        MakeGraph(LoadExample(root), 1, 2)
+        SelectSources(frm, 0)
+        Assert.True(pc(0).Width > pc(0).Height)
+        ' The page setup dialog (a Form under Mono): an orientation chosen, then OK or Cancel.
+        Dim choose = Function(orientation As String, button As String) _
+            CloseNextDialog(If(button = "ok", DialogResult.OK, DialogResult.Cancel),
+                Sub(f)
+                    DirectCast(f.Controls.Find("radio_" & orientation, True)(0), RadioButton).Checked = True
+                    DirectCast(f.Controls.Find("button_" & button, True)(0), Button).PerformClick()
+                End Sub)
+
+        choose("portrait", "ok")
+        frm.tsmPageSetup.PerformClick()
+        Assert.True(pc(0).Height > pc(0).Width)
+        Dim upright As Size = New Size(pc(0).Width, pc(0).Height)
+
+        choose("landscape", "cancel")
+        frm.tsmPageSetup.PerformClick()
+        Assert.Equal(upright, New Size(pc(0).Width, pc(0).Height))
+        frm.Close()
+    End Sub
 End Class

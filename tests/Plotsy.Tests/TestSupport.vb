@@ -29,6 +29,8 @@ Friend Module TestSupport
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(PlotsyCurUserKey, False)
         DataSource = {} : curDataSource = {} : Graph = {} : glbGraphID = -1
         AppInfo = {} : Colours = {} : Fonts = {} : LineStyle = {} : Layouts = {} : curLayoutID = -1
+        ' Page Setup changes the page size; the program starts with landscape Letter.
+        PageWidth = 11000 : PageHeight = 8500
         ' Closing a main window disposes its page bitmaps in pc but leaves them there for the next.
         ReDim pc(3)
         LoadStyles(root, "style.txt")
