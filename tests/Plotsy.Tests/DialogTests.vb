@@ -6,11 +6,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub RenameShowsTheNewNameAfterOkOnly()
-        Dim root As String = Fresh()
-        Dim frm As frmPLOTSY = MainWindow()
-        Dim id As Integer = LoadExample(root)
-        MakeGraph(id, 1, 2)
-        SelectSources(frm, id)
+        Dim frm As frmPLOTSY = MainWindowWithExampleGraph()
 
         ' The data source's context menu, Rename: frmInput shows the current name; OK takes the
         ' typed one into the list and the window title.
@@ -25,7 +21,7 @@ Public Class DialogTests
         ' Cancel keeps the name.
         CloseNextDialog(DialogResult.Cancel, Sub(f) DirectCast(f, frmInput).txtText.Text = "Other")
         frm.tscRenameDataSourceDescription.PerformClick()
-        Assert.Equal("North Ridge plot", DataSource(id).ToString())
+        Assert.Equal("North Ridge plot", DataSource(0).ToString())
         Assert.EndsWith("[North Ridge plot]", frm.Text)
         frm.Close()
     End Sub

@@ -170,10 +170,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub ClearingTheSelectionDisablesTheDataSourceCommands()
-        Dim root As String = Fresh()
-        Dim frm As frmPLOTSY = MainWindow()
-        MakeGraph(LoadExample(root), 1, 2)
-        SelectSources(frm, 0)
+        Dim frm As frmPLOTSY = MainWindowWithExampleGraph()
         Assert.True(frm.tsmViewDataSource.Enabled)
 
         ' What a right-click on empty space in the list does (lstDataSource_MouseDown).
@@ -222,10 +219,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub PageSetupPortraitLaysTheScreenPageOutUpright()
-        Dim root As String = Fresh()
-        Dim frm As frmPLOTSY = MainWindow()
-        MakeGraph(LoadExample(root), 1, 2)
-        SelectSources(frm, 0)
+        Dim frm As frmPLOTSY = MainWindowWithExampleGraph()
         Assert.True(pc(0).Width > pc(0).Height)
         ' The page setup dialog (a Form under Mono): an orientation chosen, then OK or Cancel.
         Dim choose = Function(orientation As String, button As String) _

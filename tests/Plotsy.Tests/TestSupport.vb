@@ -90,6 +90,18 @@ Friend Module TestSupport
         Return frm
     End Function
 
+    ''' <summary>
+    ''' Starts afresh with the main window showing the example data source (index 0), selected and
+    ''' drawn through a template with Height and Diameter as series.
+    ''' </summary>
+    Friend Function MainWindowWithExampleGraph() As frmPLOTSY
+        Dim root As String = Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        MakeGraph(LoadExample(root), 1, 2)
+        SelectSources(frm, 0)
+        Return frm
+    End Function
+
     ''' <summary>Loads the shipped example data source and returns its index.</summary>
     Friend Function LoadExample(ByVal root As String) As Integer
         Return LoadDataSource(root, "Growth-Plot1.tdt")
