@@ -247,7 +247,7 @@ Partial Public Class frmEditTemplate
         Dim fr As Drawing.Pen
         Dim ID As Integer
         Dim SymbSize As Single = 6.0F
-        Dim redBrush As New SolidBrush(Color.Red)
+        Dim redBrush As Brush = Brushes.Red
 
         e.DrawBackground()
 

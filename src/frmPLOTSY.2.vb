@@ -16,6 +16,7 @@ Partial Public Class frmPLOTSY
         Dim intRefreshGraph As Integer = -1
         Dim intRefreshDataSource As Integer = -1
         Dim intFileType As Integer
+        Dim intLoaded As Integer
 
         'set up dialog object
         If lstGraphTemplate.SelectedIndex = -1 Then
@@ -51,13 +52,16 @@ Partial Public Class frmPLOTSY
                 Select Case intFileType
                     Case 1 'Graphs contain data sources and graph templates
                         'load the data source first, the graph template only follows if that succeeded
-                        intRefreshDataSource = modPLOTSY.LoadDataSource(strName.Substring(0, nChr + 1), strName.Substring(nChr + 1))
-                        ' A negative result skips the template for this file
-                        If intRefreshDataSource >= 0 Then
+                        intLoaded = modPLOTSY.LoadDataSource(strName.Substring(0, nChr + 1), strName.Substring(nChr + 1))
+                        ' A negative result skips the template for this file and keeps the index of
+                        ' the last file that loaded
+                        If intLoaded >= 0 Then
+                            intRefreshDataSource = intLoaded
                             intRefreshGraph = modPLOTSY.LoadGraphTemplate(strName.Substring(0, nChr + 1), strName.Substring(nChr + 1))
                         End If
                     Case 2
-                        intRefreshDataSource = modPLOTSY.LoadDataSource(strName.Substring(0, nChr + 1), strName.Substring(nChr + 1))
+                        intLoaded = modPLOTSY.LoadDataSource(strName.Substring(0, nChr + 1), strName.Substring(nChr + 1))
+                        If intLoaded >= 0 Then intRefreshDataSource = intLoaded
                     Case 3
                         intRefreshGraph = modPLOTSY.LoadGraphTemplate(strName.Substring(0, nChr + 1), strName.Substring(nChr + 1))
                 End Select

@@ -517,6 +517,7 @@ Partial Public Class frmPLOTSY
             Next s
             sf.Dispose()
             InfFont.Dispose()
+            InfTitleFont.Dispose()
             InfBrs.Dispose()
             pen7.Dispose()
             pen6.Dispose()
@@ -621,6 +622,7 @@ Partial Public Class frmPLOTSY
 
         For i As Integer = 0 To 3
             If pc(i).Visible = True Then
+                If pc(i).gr IsNot Nothing Then pc(i).gr.Dispose()
                 If pc(i).bt Is Nothing Then
                     pc(i).bt = New Bitmap(pc(i).Width, pc(i).Height)
                 End If

@@ -336,6 +336,7 @@ Partial Public Class frmPLOTSY
         If Me.Visible = False Then Exit Sub
 
         ' Refresh the screen image
+        If g IsNot Nothing Then g.Dispose()
         If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(picGraph.Width, picGraph.Height)
         g = Graphics.FromImage(b)
@@ -507,6 +508,7 @@ Partial Public Class frmPLOTSY
                                         & Filename, Nothing, AddressOf RecentFile)
             End If
         Next
+        RecentFiles.Close()
     End Sub
 #End Region
 

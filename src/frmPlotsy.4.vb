@@ -249,6 +249,7 @@ Partial Public Class frmPLOTSY
                 End If
                 scaleFont.Dispose()
                 curPen.Dispose()
+                curPen2.Dispose()
                 scaleBrush.Dispose()
                 sf.Dispose()
 

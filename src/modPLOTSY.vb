@@ -548,6 +548,7 @@ Module modPLOTSY
         Else
             Cancelled = True
         End If
+        frm.Dispose()
     End Sub
     ''' <summary>
     ''' Replaces [DataSource] with the display names joined by ", "; sources "A" and "B" give "A,
@@ -1859,6 +1860,12 @@ Module modPLOTSY
                 If Fonts(n).fnt.Italic = True Then
                     tmp &= "I"
                 End If
+                If Fonts(n).fnt.Underline = True Then
+                    tmp &= "U"
+                End If
+                If Fonts(n).fnt.Strikeout = True Then
+                    tmp &= "S"
+                End If
                 tmp &= vbCrLf
             End If
         Next
@@ -2181,7 +2188,7 @@ Module modPLOTSY
                         Case eSeriesKind.Cluster : tmpStr &= "Cluster" & ControlChars.Tab
                     End Select
                     tmpStr &= .NameWithFields & ControlChars.Tab
-                    tmpStr &= .SeriesType.ToString & ControlChars.Tab
+                    tmpStr &= CInt(.SeriesType).ToString("0") & ControlChars.Tab
                     tmpStr &= .Units & ControlChars.Tab
                     tmpStr &= .YColName & ControlChars.Tab
                     tmpStr &= .YAxisID.ToString("0") & ControlChars.Tab
@@ -2189,7 +2196,7 @@ Module modPLOTSY
                     tmpStr &= .ThemeString & ControlChars.Tab
                     tmpStr &= .Color & ControlChars.Tab
                     tmpStr &= .LineType & ControlChars.Tab
-                    tmpStr &= .ShapeType.ToString & ControlChars.Tab
+                    tmpStr &= CInt(.ShapeType).ToString("0") & ControlChars.Tab
                     tmpStr &= .ShapeFillColor & ControlChars.Tab
                     tmpStr &= .ShapeOutColor & ControlChars.Tab
                     tmpStr &= .ShapeSize.ToString("0") & vbCrLf
@@ -2274,6 +2281,7 @@ Module modPLOTSY
                 If k < 10 AndAlso rec(i) <> "" Then rKey.SetValue(k.ToString, rec(i))
             End If
         Next
+        rKey.Close()
     End Sub
 
 #End Region
@@ -2619,7 +2627,9 @@ Module modPLOTSY
         End If
         'Draw Colour shape
         Dim rec As New Rectangle(e.Bounds.X + 1, e.Bounds.Y + 1, 47, e.Bounds.Height - 3)
-        e.Graphics.FillRectangle(New SolidBrush(Colours(id).colour), rec)
+        Using swatch As New SolidBrush(Colours(id).colour)
+            e.Graphics.FillRectangle(swatch, rec)
+        End Using
         e.Graphics.DrawRectangle(pn, rec)
         e.Graphics.DrawString(Colours(id).name, e.Font, br, _
                               New RectangleF(e.Bounds.X + DefaultRowInc, e.Bounds.Y, e.Bounds.Width - DefaultRowInc, e.Bounds.Height))
