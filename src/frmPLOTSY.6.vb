@@ -60,9 +60,9 @@ Partial Public Class frmPLOTSY
                 End If
 
                 If Not (curDataSource(dsCnt).curGraphTemplateID = -1) Then
-                    ' Only sources whose X-axis units match the first source's are overlaid; the
-                    ' others are left out of ds.
-                    If Graph(curDataSource(dsCnt).curGraphTemplateID).Axes(0).calcUnits = Graph(curDataSource(0).curGraphTemplateID).Axes(0).calcUnits Then
+                    ' Only sources whose X-axis units match the first overlaid source's are
+                    ' overlaid; the others are left out of ds.
+                    If cnt = -1 OrElse Graph(curDataSource(dsCnt).curGraphTemplateID).Axes(0).calcUnits = Graph(ds(0).curGraphTemplateID).Axes(0).calcUnits Then
                         cnt = cnt + 1
                         ds(cnt) = curDataSource(dsCnt)
                     End If
@@ -75,7 +75,7 @@ Partial Public Class frmPLOTSY
             ds(0) = curDataSource(curRunID)
         End If
 
-        If ds(0).curGraphTemplateID = -1 Then Exit Function
+        If ds.Length = 0 OrElse ds(0).curGraphTemplateID = -1 Then Exit Function
 
         'Calculate scales for comman units and fudge them so that they are the same for all axis (except for LockXAxis)
         If chkScale.Checked Then
@@ -202,6 +202,11 @@ Partial Public Class frmPLOTSY
         End If
     End Function
 
+
+    ' Every run of the print job starts again at source 0, also when the preview runs it again.
+    Private Sub docPrint_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles docPrint.BeginPrint
+        glbCurPage = -1
+    End Sub
 
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
         Dim offsetX, offsetY As Single

@@ -527,11 +527,11 @@ Partial Public Class frmPLOTSY
                                 End If
                             End If
 
-                            If .GraphType = eGraphType.BarSeries AndAlso SeriesIDBar(j) <> -1 Then
+                            If .GraphType = eGraphType.BarSeries AndAlso SeriesIDBar(j) <> -1 AndAlso SeriesIDClustered(i) <> -1 Then
 
                                 ' This is the pixel y of value 0 on the series' Y axis. The +1 is
                                 ' there because Axes(0) is the X axis.
-                                Dim yb1 As Single = CL.drw.y + CL.drw.ht - CSng(.Axes(.SerThm(i).YAxisID + 1).calcScale * (0 - .Axes(.SerThm(i).YAxisID + 1).calcMin))
+                                Dim yb1 As Single = CL.drw.y + CL.drw.ht - CSng(.Axes(.SerThm(SeriesIDClustered(i)).YAxisID + 1).calcScale * (0 - .Axes(.SerThm(SeriesIDClustered(i)).YAxisID + 1).calcMin))
 
                                 Dim idx As Integer = -1
                                 'ie. series is fixed against fixed column in record e.g. ThemeString = Age, Col = Age, ThemeID=1
@@ -542,7 +542,7 @@ Partial Public Class frmPLOTSY
 
                                     End If
                                 Next
-                                If idx <> -1 And .SerThm(i).YColID <> -1 Then
+                                If idx <> -1 And .SerThm(SeriesIDClustered(i)).YColID <> -1 Then
                                     SetBrush(.SerThm(SeriesIDBar(j)).ColorID, cmbOverlayMode.SelectedIndex, JSourceID, curbrush)
                                     SetPen(.SerThm(SeriesIDBar(j)).ShapeOutColorID, -2, cmbOverlayMode.SelectedIndex, JSourceID, BlackPen)
 
@@ -551,13 +551,13 @@ Partial Public Class frmPLOTSY
 
                                     'bar size
                                     Dim xb As Double = i
-                                    Dim xb1 As Double = curDataSource(JSourceID).Data(.SerThm(i).YColID, idx)
+                                    Dim xb1 As Double = curDataSource(JSourceID).Data(.SerThm(SeriesIDClustered(i)).YColID, idx)
 
                                     Dim r1 As New RectangleF
                                     'calc position for the record and series 
                                     r1.X = CL.drw.x + CSng((.Axes(0).calcScale * (xb - .Axes(0).calcMin)) + (.Axes(0).calcScale * 0.1))
 
-                                    r1.Height = CSng(.Axes(.SerThm(i).YAxisID + 1).calcScale * curDataSource(JSourceID).Data(.SerThm(i).YColID, idx))
+                                    r1.Height = CSng(.Axes(.SerThm(SeriesIDClustered(i)).YAxisID + 1).calcScale * curDataSource(JSourceID).Data(.SerThm(SeriesIDClustered(i)).YColID, idx))
                                     r1.Y = yb1 - r1.Height
                                     r1.Width = width
                                     r1.X += (i * curDataSource.GetLength(0)) + (j * r1.Width)

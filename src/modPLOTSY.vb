@@ -1910,7 +1910,8 @@ Module modPLOTSY
             For j = 0 To .SerThm.GetUpperBound(0)
                 With .SerThm(j)
                     .YColID = LookupColumnID(.YColName, Graph(ID).AppTypeID)
-                    .ThemeColID = LookupColumnID(.ThemeColName, Graph(ID).AppTypeID)
+                    ' A row with neither theme column nor theme string is a plain column series.
+                    .ThemeColID = If(.ThemeColName = "" AndAlso .ThemeString = "", -1, LookupColumnID(.ThemeColName, Graph(ID).AppTypeID))
                     .LineTypeID = LookupLineStyleID(.LineType)
                     .ColorID = LookupColourID(.Color)
                     .ShapeFillColorID = LookupColourID(.ShapeFillColor)
@@ -2887,15 +2888,13 @@ Module modPLOTSY
                     n += 1
                     glbGraph.SerThm(n) = NewSub(i)
                 Next
-                ' SetYAxis runs on the selected series alone; the set-aside rows are appended
-                ' after it.
-                Call SetYAxis(glbGraph)
-
                 ReDim Preserve glbGraph.SerThm(glbGraph.SerThm.GetUpperBound(0) + savSub.GetUpperBound(0) + 1)
                 For j = 0 To savSub.GetUpperBound(0)
                     n += 1
                     glbGraph.SerThm(n) = savSub(j)
                 Next
+                ' SetYAxis runs with the set-aside rows appended, so the axes they use are kept.
+                Call SetYAxis(glbGraph)
 
             End If
             RemoveUnusedYAxis(glbGraph)

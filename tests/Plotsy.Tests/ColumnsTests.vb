@@ -84,4 +84,24 @@ Public Class ColumnsTests
             Assert.All(.SerThm.Skip(1), Sub(s) Assert.Equal(4, s.ThemeColID))
         End With
     End Sub
+
+    <Fact>
+    Public Sub SelectSeriesInABarGraphLeavesEveryRowOnAnAxis()
+        Dim ds As Integer = LoadExample(Fresh())
+        ' Height on Y1, and the bar row (Age, in years) alone on Y2.
+        glbGraphID = MakeBarGraph(ds, {1}, {"30"})
+        CloseNextDialog(DialogResult.OK,
+            Sub(f)
+                With DirectCast(f, frmColumns)
+                    .lstUnSelected.SelectedIndex = .lstUnSelected.FindStringExact("Volume")
+                    .cmdAdd.PerformClick()
+                End With
+            End Sub)
+
+        SelectSeries(Graph(glbGraphID))
+
+        Dim g As clsGraph = Graph(glbGraphID)
+        Assert.Equal(3, g.SerThm.Length)
+        Assert.All(g.SerThm, Sub(s) Assert.InRange(s.YAxisID, 0, g.Axes.GetUpperBound(0) - 1))
+    End Sub
 End Class

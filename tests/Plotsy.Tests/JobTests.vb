@@ -239,4 +239,75 @@ Public Class JobTests
         Assert.Equal(upright, New Size(pc(0).Width, pc(0).Height))
         frm.Close()
     End Sub
+
+    <Fact>
+    Public Sub BarGraphTakesEachBarFromItsClusterColumn()
+        Dim root As String = Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        Dim ds As Integer = LoadExample(root)
+        ' Volume (Line1) on Y1 and bars for ages 30 (Line2) and 50 (Line3), listed before the
+        ' cluster row as a template may list them.
+        Dim g As Integer = MakeBarGraph(ds, {3}, {"30", "50"})
+        Graph(g).SerThm = {Graph(g).SerThm(1), Graph(g).SerThm(2), Graph(g).SerThm(0)}
+
+        SelectSources(frm, ds)
+
+        Dim drawn As HashSet(Of Integer) = PlotColours(frm, 0)
+        Assert.Contains(Argb("Line2"), drawn)
+        Assert.Contains(Argb("Line3"), drawn)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OverlayDrawsTheSourcesWithATemplateWhenTheFirstHasNone()
+        Dim root As String = Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        ' Plot0 shows other columns, so the template made for Plot1 does not fit it.
+        File.WriteAllText(root & "Growth-Plot0.tdt", File.ReadAllText(root & "Growth-Plot1.tdt").Replace("1,2,3", "1,2"))
+        LoadDataSource(root, "Growth-Plot0.tdt")
+        MakeGraph(LoadExample(root), 1, 2)
+        ' Binding the list selects Plot0, and choosing Plot1 keeps it: both times its New Graph is
+        ' cancelled. Then Plot1 alone is shown, overlaid.
+        CloseNextDialog(DialogResult.Cancel, Sub(f) CloseNextDialog(DialogResult.Cancel))
+        SelectSources(frm, 1)
+        frm.lstDataSource.SetSelected(0, False)
+        frm.optOverlay.Checked = True
+
+        ' Plot0 chosen as well: its New Graph is cancelled, then the overlay is drawn again.
+        CloseNextDialog(DialogResult.Cancel)
+        frm.lstDataSource.SetSelected(0, True)
+        frm.cmbOverlayMode.SelectedIndex = 1
+
+        Assert.Equal(-1, DataSource(0).curGraphTemplateID)
+        Assert.Contains(Argb("Line1"), PlotColours(frm, 0))
+
+        ' Plot0 alone, its New Graph cancelled again: nothing is overlaid, and nothing drawn.
+        CloseNextDialog(DialogResult.Cancel)
+        frm.lstDataSource.SetSelected(1, False)
+        frm.cmbOverlayMode.SelectedIndex = 0
+        Assert.DoesNotContain(Argb("Line1"), PlotColours(frm, 0))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SavedGraphTemplateKeepsItsFolderAndName()
+        Dim root As String = Fresh()
+        Dim frm As frmPLOTSY = MainWindow()
+        pathUser = root
+        MakeGraph(LoadExample(root), 1, 2)
+        SelectSources(frm, 0)
+
+        ' The save dialog (a Form under Mono): a name typed in the AppType's folder, Save pressed.
+        CloseNextDialog(DialogResult.OK,
+            Sub(sd)
+                sd.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = root & "Growth/Heights"
+                sd.AcceptButton.PerformClick()
+            End Sub)
+        frm.tsmSaveGraphTemplate.PerformClick()
+
+        Assert.Equal(root & "Growth/", Graph(0).Path)
+        Assert.Equal("Heights.grt", Graph(0).FileName)
+        Assert.Equal(1, LoadGraphTemplate(Graph(0).Path, Graph(0).FileName))
+        frm.Close()
+    End Sub
 End Class

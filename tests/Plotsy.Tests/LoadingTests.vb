@@ -70,6 +70,8 @@ Public Class LoadingTests
             Assert.Equal(2, .SerThm.Length)
             Assert.Equal(1, .SerThm(0).YColID)
             Assert.Equal(3, .SerThm(1).YColID)
+            ' Column series have no theme column.
+            Assert.All(.SerThm, Sub(s) Assert.Equal(-1, s.ThemeColID))
             Assert.Equal(LookupColourID("Line2"), .SerThm(1).ColorID)
             Assert.Equal(Graph(g).Axes.Length, .Axes.Length)
         End With

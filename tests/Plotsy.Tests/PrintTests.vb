@@ -22,6 +22,12 @@ Public Class PrintTests
         CloseNextDialog(DialogResult.OK,
             Sub(f)
                 Dim ctl As PrintPreviewControl = DirectCast(f, PrintPreviewDialog).PrintPreviewControl
+                ' The preview is made three times, as a print from the preview runs the job again:
+                ' every run draws the page.
+                For run As Integer = 1 To 2
+                    ctl.DrawToBitmap(New Bitmap(ctl.Width, ctl.Height), New Rectangle(0, 0, ctl.Width, ctl.Height))
+                    ctl.InvalidatePreview()
+                Next
                 shown = New Bitmap(ctl.Width, ctl.Height)
                 ctl.DrawToBitmap(shown, New Rectangle(0, 0, ctl.Width, ctl.Height))
             End Sub)

@@ -126,6 +126,31 @@ Friend Module TestSupport
     End Function
 
     ''' <summary>
+    ''' Makes a bar graph of a loaded data source: a Cluster row for each given column, then a Bar
+    ''' row for each given age (theme column Age), as SelectThemeRow orders them; the rows are put
+    ''' on Y axes as there. Returns its index.
+    ''' </summary>
+    Friend Function MakeBarGraph(ByVal dsID As Integer, ByVal colIDs() As Integer, ByVal ages() As String) As Integer
+        Dim id As Integer = MakeGraph(dsID)
+        With Graph(id)
+            .GraphType = eGraphType.BarSeries
+            ReDim .SerThm(colIDs.Length + ages.Length - 1)
+            For i As Integer = 0 To .SerThm.GetUpperBound(0)
+                .SerThm(i) = New clsSerThm
+                If i < colIDs.Length Then
+                    AddTheme(.SerThm(i), .GraphType, .AppTypeID, -1, colIDs(i), i)
+                Else
+                    AddTheme(.SerThm(i), .GraphType, .AppTypeID, 0, .defYAxisColID, i)
+                    .SerThm(i).ThemeString = ages(i - colIDs.Length)
+                End If
+            Next
+        End With
+        SetYAxis(Graph(id))
+        RemoveUnusedYAxis(Graph(id))
+        Return id
+    End Function
+
+    ''' <summary>
     ''' Starts afresh with one file, name (a path under the new folder), as the program saves it: a
     ''' template of the example, named after the file, with the given columns as series, and for a
     ''' .gph the data source after it as Save Graph writes it (the graph's columns only). Returns
