@@ -291,11 +291,10 @@ Public Class JobTests
 
     <Fact>
     Public Sub SavedGraphTemplateKeepsItsFolderAndName()
-        Dim root As String = Fresh()
-        Dim frm As frmPLOTSY = MainWindow()
+        Dim frm As frmPLOTSY = MainWindowWithExampleGraph()
+        ' The window's load moved the user folder; here it is the test folder again.
+        Dim root As String = DataSource(0).Path
         pathUser = root
-        MakeGraph(LoadExample(root), 1, 2)
-        SelectSources(frm, 0)
 
         ' The save dialog (a Form under Mono): a name typed in the AppType's folder, Save pressed.
         CloseNextDialog(DialogResult.OK,
