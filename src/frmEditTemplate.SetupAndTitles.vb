@@ -24,37 +24,37 @@ Partial Public Class frmEditTemplate
         'set up symbol combo
         cmbSymbol.Items.Clear()
         'set of ellipse symbols centred at 0,0
-        cmbSymbol.Items.Add((1 + 2 + 4))
-        cmbSymbol.Items.Add((1 + 2 + 8))
-        cmbSymbol.Items.Add((1 + 2 + 16))
-        cmbSymbol.Items.Add((1 + 2 + 32))
-        cmbSymbol.Items.Add((1 + 2 + 64))
-        cmbSymbol.Items.Add((1 + 2 + 128))
-        cmbSymbol.Items.Add((1 + 2 + 256))
-        cmbSymbol.Items.Add((1 + 2 + 512))
+        cmbSymbol.Items.Add(eShape.outline Or eShape.filled Or eShape.circle)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.filled Or eShape.square)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.filled Or eShape.diamond)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.filled Or eShape.triangle)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.filled Or eShape.star4)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.filled Or eShape.star5)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.filled Or eShape.star6)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.filled Or eShape.star8)
+
+        'set of 8 point outline shapes in the lower half of a square
+        cmbSymbol.Items.Add(eShape.outline Or eShape.circle)
+        ' Each item combines outline, filled or both with one shape. This group keeps outline and
+        ' drops filled.
+        cmbSymbol.Items.Add(eShape.outline Or eShape.square)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.diamond)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.triangle)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.star4)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.star5)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.star6)
+        cmbSymbol.Items.Add(eShape.outline Or eShape.star8)
 
         'set of 8 point filled shapes in the lower half of a square
-        cmbSymbol.Items.Add((1 + 4))
-        ' Each item is a sum of distinct powers of two: 1 and 2 combine freely with one shape bit
-        ' from 4 to 512. This group keeps 1 and drops 2.
-        cmbSymbol.Items.Add((1 + 8))
-        cmbSymbol.Items.Add((1 + 16))
-        cmbSymbol.Items.Add((1 + 32))
-        cmbSymbol.Items.Add((1 + 64))
-        cmbSymbol.Items.Add((1 + 128))
-        cmbSymbol.Items.Add((1 + 256))
-        cmbSymbol.Items.Add((1 + 512))
-
-        'set of 8 point outine shapes in the lower half of a square
-        cmbSymbol.Items.Add((2 + 4))
-        ' This group keeps 2 and drops 1.
-        cmbSymbol.Items.Add((2 + 8))
-        cmbSymbol.Items.Add((2 + 16))
-        cmbSymbol.Items.Add((2 + 32))
-        cmbSymbol.Items.Add((2 + 64))
-        cmbSymbol.Items.Add((2 + 128))
-        cmbSymbol.Items.Add((2 + 256))
-        cmbSymbol.Items.Add((2 + 512))
+        cmbSymbol.Items.Add(eShape.filled Or eShape.circle)
+        ' This group keeps filled and drops outline.
+        cmbSymbol.Items.Add(eShape.filled Or eShape.square)
+        cmbSymbol.Items.Add(eShape.filled Or eShape.diamond)
+        cmbSymbol.Items.Add(eShape.filled Or eShape.triangle)
+        cmbSymbol.Items.Add(eShape.filled Or eShape.star4)
+        cmbSymbol.Items.Add(eShape.filled Or eShape.star5)
+        cmbSymbol.Items.Add(eShape.filled Or eShape.star6)
+        cmbSymbol.Items.Add(eShape.filled Or eShape.star8)
 
         'setup graph template types
         ReDim GraphType(2)
@@ -287,9 +287,9 @@ Partial Public Class frmEditTemplate
         Dim st As Integer
         Dim s As Integer
         lstSeries.Items.Clear()
-        ' Series are grouped by SeriesKind value 0, 1 and 2 in that order; a series of any other
-        ' kind is not listed.
-        For st = 0 To 2
+        ' Series are grouped by SeriesKind Series, Bar and Cluster in that order; a series of any
+        ' other kind is not listed.
+        For st = eSeriesKind.Series To eSeriesKind.Cluster
             For s = 0 To edtGraph.SerThm.GetUpperBound(0)
                 If edtGraph.SerThm(s).SeriesKind = st Then lstSeries.Items.Add(edtGraph.SerThm(s))
             Next
@@ -302,7 +302,7 @@ Partial Public Class frmEditTemplate
     Private Sub cmdLineAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectColumns.Click
         SelectSeries(edtGraph)
         RefreshSeries()
-        RefreshPagesVisible(False, 1023)
+        RefreshPagesVisible(False, eRedraw.All)
     End Sub
 
     Private Sub EditGraphType()
@@ -528,7 +528,7 @@ Partial Public Class frmEditTemplate
             ' The title height changes the space left for the plot, so the layout is recalculated
             ' before the pages are redrawn.
             CalcGraphLayout(curLayoutID, edtGraphID, My.Forms.frmPLOTSY.chkGraphOnly.Checked, eMode.screen)
-            RefreshPagesVisible(False, 1023)
+            RefreshPagesVisible(False, eRedraw.All)
         End If
     End Sub
 
@@ -537,7 +537,7 @@ Partial Public Class frmEditTemplate
             edtGraph.Axes(curAxisID).AxisSize = Convert.ToInt32(numAxisSize.Value * 1000)
             ' As with the title height, the layout must be recalculated before the redraw.
             CalcGraphLayout(curLayoutID, edtGraphID, My.Forms.frmPLOTSY.chkGraphOnly.Checked, eMode.screen)
-            RefreshPagesVisible(False, 1023)
+            RefreshPagesVisible(False, eRedraw.All)
         End If
     End Sub
 
@@ -545,7 +545,7 @@ Partial Public Class frmEditTemplate
         If tbsEditGraph.Visible Then
             edtGraph.Axes(curAxisID).TitleText = txtAxisTitle.Text
             ' Only the current axis is redrawn. Grid changes further down redraw the whole pages.
-            RefreshPageAxisID(pc(grpID).gr, grpID, curAxisID, 0)
+            RefreshPageAxisID(pc(grpID).gr, grpID, curAxisID, eRedraw.None)
         End If
     End Sub
 
@@ -553,7 +553,7 @@ Partial Public Class frmEditTemplate
         If tbsEditGraph.Visible Then
             edtGraph.Axes(curAxisID).TitleColour = cmbColorAT.Text
             edtGraph.Axes(curAxisID).TitleColourID = cmbColorAT.SelectedIndex
-            RefreshPageAxisID(pc(grpID).gr, grpID, curAxisID, 0)
+            RefreshPageAxisID(pc(grpID).gr, grpID, curAxisID, eRedraw.None)
         End If
     End Sub
 
@@ -561,7 +561,7 @@ Partial Public Class frmEditTemplate
         If tbsEditGraph.Visible Then
             edtGraph.Axes(curAxisID).TitleFont = cmbFontAT.Text
             edtGraph.Axes(curAxisID).TitleFontID = cmbFontAT.SelectedIndex
-            RefreshPageAxisID(pc(grpID).gr, grpID, curAxisID, 0)
+            RefreshPageAxisID(pc(grpID).gr, grpID, curAxisID, eRedraw.None)
         End If
     End Sub
 
@@ -569,7 +569,7 @@ Partial Public Class frmEditTemplate
         If tbsEditGraph.Visible Then
             edtGraph.Axes(curAxisID).ScaleFont = cmbFontAS.Text
             edtGraph.Axes(curAxisID).ScaleFontID = cmbFontAS.SelectedIndex
-            RefreshPageAxisID(pc(grpID).gr, grpID, curAxisID, 0)
+            RefreshPageAxisID(pc(grpID).gr, grpID, curAxisID, eRedraw.None)
         End If
     End Sub
 
@@ -577,7 +577,7 @@ Partial Public Class frmEditTemplate
         If tbsEditGraph.Visible Then
             edtGraph.Axes(curAxisID).ScaleColour = cmbColorAS.Text
             edtGraph.Axes(curAxisID).ScaleColourID = cmbColorAS.SelectedIndex
-            RefreshPageAxisID(pc(grpID).gr, grpID, curAxisID, 0)
+            RefreshPageAxisID(pc(grpID).gr, grpID, curAxisID, eRedraw.None)
         End If
     End Sub
 
@@ -585,7 +585,7 @@ Partial Public Class frmEditTemplate
         If tbsEditGraph.Visible Then
             edtGraph.Axes(curAxisID).GridColour = cmbColorAG.Text
             edtGraph.Axes(curAxisID).GridColourID = cmbColorAG.SelectedIndex
-            RefreshPagesVisible(False, 1023)
+            RefreshPagesVisible(False, eRedraw.All)
         End If
     End Sub
 
@@ -593,7 +593,7 @@ Partial Public Class frmEditTemplate
         If tbsEditGraph.Visible Then
             edtGraph.Axes(curAxisID).GridLineType = cmbLineStyleAG.Text
             edtGraph.Axes(curAxisID).GridLineTypeID = cmbLineStyleAG.SelectedIndex
-            RefreshPagesVisible(False, 1023)
+            RefreshPagesVisible(False, eRedraw.All)
         End If
     End Sub
 
@@ -610,7 +610,7 @@ Partial Public Class frmEditTemplate
                 Case 3
                     edtGraph.Axes(curAxisID).TicMinor = 10
             End Select
-            RefreshPagesVisible(False, 1023)
+            RefreshPagesVisible(False, eRedraw.All)
         End If
     End Sub
 

@@ -229,10 +229,10 @@ Partial Public Class frmPLOTSY
                                                 End If
                                         End Select
 
-                                        ' Points whose y equals -100000000 are left out and take
-                                        ' no slot in pnt, so a line joins the points on either
-                                        ' side of them.
-                                        If yAxisValue <> -100000000 Then
+                                        ' Points whose y equals BADVAL are left out and take no
+                                        ' slot in pnt, so a line joins the points on either side
+                                        ' of them.
+                                        If yAxisValue <> BADVAL Then
                                             'add the point to the graph
                                             tc = tc + 1
                                             ' Axes(0) is the x axis. Y axis k of a series is

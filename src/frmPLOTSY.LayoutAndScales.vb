@@ -636,9 +636,8 @@ Partial Public Class frmPLOTSY
         Else
             For dsCtr = 0 To curDataSource.Data.GetUpperBound(1)
                 tmpValue = curDataSource.Data(ColID, dsCtr)
-                ' Values equal to -100000000.0 are skipped; if all are skipped, min and max are
-                ' left unchanged.
-                If tmpValue <> -100000000.0 Then
+                ' BADVAL values are skipped; if all are skipped, min and max are left unchanged.
+                If tmpValue <> BADVAL Then
                     If InitializeFirst Then
                         max = tmpValue
                         min = tmpValue

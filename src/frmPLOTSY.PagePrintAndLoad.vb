@@ -7,7 +7,7 @@ Imports System.IO
 Partial Public Class frmPLOTSY
     Inherits System.Windows.Forms.Form
 
-    Private Function RefreshCurrentPage(ByRef gr As Graphics, ByVal curRunID As Integer, Optional ByVal redraw As eRedraw = &H3FF) As Boolean
+    Private Function RefreshCurrentPage(ByRef gr As Graphics, ByVal curRunID As Integer, Optional ByVal redraw As eRedraw = eRedraw.All) As Boolean
         Dim ds() As clsDataSource
         Dim maxScale As Double
         Dim curUnits As String
@@ -37,7 +37,7 @@ Partial Public Class frmPLOTSY
         RefreshCurrentPage = True
 
         'First time (full screen) redraw
-        If redraw = &H3FF Then
+        If redraw = eRedraw.All Then
             'Clear graph window
             gr.Clear(Colours(Graph(glbGraphID).BackgroundColourID).colour)
         End If
@@ -117,12 +117,12 @@ Partial Public Class frmPLOTSY
         'End of above code
         '********************************************************************************************
 
-        If (redraw And eRedraw.Title) = eRedraw.Title Then DrawTitle(gr, ds, redraw <> &H3FF)
-        If (redraw And eRedraw.Xaxis) = eRedraw.Xaxis Then DrawAxis(gr, 0, ds, redraw <> &H3FF)
-        If (redraw And eRedraw.Y1axis) = eRedraw.Y1axis Then DrawAxis(gr, 1, ds, redraw <> &H3FF)
-        If (redraw And eRedraw.Y2axis) = eRedraw.Y2axis Then DrawAxis(gr, 2, ds, redraw <> &H3FF)
+        If (redraw And eRedraw.Title) = eRedraw.Title Then DrawTitle(gr, ds, redraw <> eRedraw.All)
+        If (redraw And eRedraw.Xaxis) = eRedraw.Xaxis Then DrawAxis(gr, 0, ds, redraw <> eRedraw.All)
+        If (redraw And eRedraw.Y1axis) = eRedraw.Y1axis Then DrawAxis(gr, 1, ds, redraw <> eRedraw.All)
+        If (redraw And eRedraw.Y2axis) = eRedraw.Y2axis Then DrawAxis(gr, 2, ds, redraw <> eRedraw.All)
         If (redraw And eRedraw.Graph) = eRedraw.Graph Then
-            If redraw <> &H3FF Then
+            If redraw <> eRedraw.All Then
                 Dim rect As RectangleF
                 PosToRectF(CL.drw, rect)
                 gr.FillRectangle(Brushes.WhiteSmoke, rect)
@@ -182,7 +182,7 @@ Partial Public Class frmPLOTSY
         ' Graph-only layouts skip the legend and borders.
         If Not CL.GraphOnly Then
             If (redraw And eRedraw.Legend) = eRedraw.Legend Then
-                If redraw <> &H3FF Then
+                If redraw <> eRedraw.All Then
                     Dim rect As RectangleF
                     PosToRectF(CL.lgd, rect)
                     gr.FillRectangle(Brushes.WhiteSmoke, rect)

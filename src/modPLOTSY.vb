@@ -903,7 +903,7 @@ Module modPLOTSY
                                     If .AppTypeID < 0 Then
                                         ReDim Preserve DataSource(DataSource.GetUpperBound(0) - 1)
                                         MessageBox.Show("AppType file could not be found: " & line)
-                                        Return -2
+                                        Return eErrorCodes.colFileNotAvailable
                                     End If
                                     .AppType = AppInfo(.AppTypeID).AppType
 
@@ -915,7 +915,7 @@ Module modPLOTSY
                                     ' columns it is 11, and Data gets columns 0 to 11. The
                                     ' identity ColOrder below makes file field i fill column i
                                     ' unless a *ColID line says otherwise.
-                                    ReDim .Data(.ColAmt, 350) 'Add 350 blank rows
+                                    ReDim .Data(.ColAmt, DefaultRowAmt) 'Add DefaultRowAmt blank rows
                                     For k = 0 To .ColImported.GetUpperBound(0)
                                         .ColImported(k) = 0
                                         .ColOrder(k) = k
