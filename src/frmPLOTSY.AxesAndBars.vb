@@ -270,7 +270,7 @@ Partial Public Class frmPLOTSY
             With .Axes(AxisID)
                 'Store line-types in a pen object
                 Dim curPen As New Pen(Colours(.GridColourID).colour)
-                curPen.Width = Convert.ToSingle(LineStyle(.GridLineTypeID).Thickness)
+                curPen.Width = LineStyle(.GridLineTypeID).Thickness
                 curPen.DashStyle = CType(LineStyle(.GridLineTypeID).LineTypeID, Drawing2D.DashStyle)
                 ' A grid is drawn only when GridOn is exactly 1.
                 If (.calcInc > 0 AndAlso .GridOn = 1) Then
@@ -360,7 +360,7 @@ Partial Public Class frmPLOTSY
             End If
         Else
             curpen.Color = Colours(ColorID).colour
-            curpen.Width = Convert.ToSingle(LineStyle(LineTypeID).Thickness)
+            curpen.Width = LineStyle(LineTypeID).Thickness
             curpen.DashStyle = CType(LineStyle(LineTypeID).LineTypeID, Drawing2D.DashStyle)
 
             Select Case OverlayMethod
@@ -370,7 +370,7 @@ Partial Public Class frmPLOTSY
                     ' Line-style overlay keeps the ColorID colour and takes width and dash from
                     ' the style named Line1, Line2 and so on.
                     Dim LineType = LookupLineStyleID("Line" & (DataSourceID + 1).ToString("0"))
-                    curpen.Width = Convert.ToSingle(LineStyle(LineType).Thickness)
+                    curpen.Width = LineStyle(LineType).Thickness
                     curpen.DashStyle = CType(LineStyle(LineType).LineTypeID, Drawing2D.DashStyle)
 
                 Case Else

@@ -211,7 +211,7 @@ Partial Public Class frmPLOTSY
                             Graph(glbGraphID).AppTypeID, Graph(glbGraphID).defThemeColID,
                             Graph(glbGraphID).defYAxisColID, j)
                         Graph(glbGraphID).SerThm(j).ThemeString =
-                            CStr(AppInfo(Graph(glbGraphID).AppTypeID).Lookup(Graph(glbGraphID).defThemeColID).Words(j))
+                            AppInfo(Graph(glbGraphID).AppTypeID).Lookup(Graph(glbGraphID).defThemeColID).Words(j)
                     Next j
                     SetYAxis(Graph(glbGraphID))
                     RemoveUnusedYAxis(Graph(glbGraphID))

@@ -7,8 +7,8 @@ Partial Public Class frmPLOTSY
 
 	Private Sub SplitContainer1_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles SplitContainer1.SplitterMoved
 		' Both boxes keep their left offset and stretch to the panel's right edge.
-		grpGraph.Width = CType(SplitContainer1.Panel1.Width - grpGraph.Left, Integer)
-		grpRun.Width = CType(SplitContainer1.Panel1.Width - grpRun.Left, Integer)
+		grpGraph.Width = SplitContainer1.Panel1.Width - grpGraph.Left
+		grpRun.Width = SplitContainer1.Panel1.Width - grpRun.Left
 	End Sub
 	
 	

@@ -478,7 +478,7 @@ Partial Public Class frmPLOTSY
 
                             SetBrush(.SerThm(ser).ColorID, cmbOverlayMode.SelectedIndex, s, fillBrush1)
                             SetPen(.SerThm(ser).ShapeOutColorID, -2, cmbOverlayMode.SelectedIndex, s, pen6)
-                            tsng = Convert.ToSingle(.SerThm(ser).ShapeSize)
+                            tsng = .SerThm(ser).ShapeSize
                             st = .SerThm(ser).ShapeType
                             If (st And eShape.circle) = eShape.circle Then
                                 If (st And eShape.filled) = eShape.filled Then

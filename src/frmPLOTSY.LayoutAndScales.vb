@@ -13,13 +13,13 @@ Partial Public Class frmPLOTSY
         Dim EnableGraph As Boolean
         Dim EnableSeries As Boolean
         Dim EnableThemes As Boolean
-        EnableGraph = CBool(lstDataSource.SelectedIndex > -1 And _
-            lstGraphTemplate.SelectedIndex > -1)
+        EnableGraph = lstDataSource.SelectedIndex > -1 And _
+            lstGraphTemplate.SelectedIndex > -1
         EnableSeries = EnableGraph
         EnableThemes = EnableGraph
         If EnableGraph Then
             ' Themes are offered only when the selected template has a theme column.
-            EnableThemes = CBool(Not Graph(lstGraphTemplate.SelectedIndex).defThemeColID = -1)
+            EnableThemes = Not Graph(lstGraphTemplate.SelectedIndex).defThemeColID = -1
             EnableSeries = True
         End If
         tsmEditGraphType.Enabled = EnableGraph
@@ -39,13 +39,13 @@ Partial Public Class frmPLOTSY
         If lstGraphTemplate.SelectedIndex <> -1 Then
             ' Exactly one of the series and themes buttons is visible, chosen by whether the
             ' template has a theme column.
-            butSeries.Visible = CBool(Not Graph(lstGraphTemplate.SelectedIndex).defThemeColID <> -1)
-            butThemes.Visible = CBool(Graph(lstGraphTemplate.SelectedIndex).defThemeColID <> -1)
+            butSeries.Visible = Not Graph(lstGraphTemplate.SelectedIndex).defThemeColID <> -1
+            butThemes.Visible = Graph(lstGraphTemplate.SelectedIndex).defThemeColID <> -1
         End If
-        tscDeleteGraphTemplate.Enabled = CBool(lstGraphTemplate.SelectedIndex > -1)
-        tscSaveGraphTemplate.Enabled = CBool(lstGraphTemplate.SelectedIndex > -1)
-        tsmSaveGraphTemplate.Enabled = CBool(lstGraphTemplate.SelectedIndex > -1)
-        mnuDataSource.Enabled = CBool(lstDataSource.SelectedIndex > -1)
+        tscDeleteGraphTemplate.Enabled = lstGraphTemplate.SelectedIndex > -1
+        tscSaveGraphTemplate.Enabled = lstGraphTemplate.SelectedIndex > -1
+        tsmSaveGraphTemplate.Enabled = lstGraphTemplate.SelectedIndex > -1
+        mnuDataSource.Enabled = lstDataSource.SelectedIndex > -1
         tsmPrintGraph.Enabled = EnableGraph
         tsmPrintPreview.Enabled = EnableGraph
         tsbPrint.Enabled = EnableGraph
@@ -53,15 +53,15 @@ Partial Public Class frmPLOTSY
         tsmSaveGraph.Enabled = EnableGraph
         tsbSaveGraph.Enabled = EnableGraph
         tsmExportGraph.Enabled = EnableGraph
-        tsmExportData.Enabled = CBool(lstDataSource.SelectedIndex > -1)
-        tsmCopy.Enabled = CBool(lstDataSource.SelectedIndex > -1)
-        tsbCopy.Enabled = CBool(lstDataSource.SelectedIndex > -1)
-        butNewGraphType.Enabled = CBool(lstDataSource.SelectedIndex > -1)
-        tsbNewGraphType.Enabled = CBool(lstDataSource.SelectedIndex > -1)
-        tsmNewGraphType.Enabled = CBool(lstDataSource.SelectedIndex > -1)
-        tsbViewDataSource.Enabled = CBool(lstDataSource.SelectedIndex > -1)
-        tsmViewDataSource.Enabled = CBool(lstDataSource.SelectedIndex > -1)
-        tscNewGraphTemplate.Enabled = CBool(lstDataSource.SelectedIndex > -1)
+        tsmExportData.Enabled = lstDataSource.SelectedIndex > -1
+        tsmCopy.Enabled = lstDataSource.SelectedIndex > -1
+        tsbCopy.Enabled = lstDataSource.SelectedIndex > -1
+        butNewGraphType.Enabled = lstDataSource.SelectedIndex > -1
+        tsbNewGraphType.Enabled = lstDataSource.SelectedIndex > -1
+        tsmNewGraphType.Enabled = lstDataSource.SelectedIndex > -1
+        tsbViewDataSource.Enabled = lstDataSource.SelectedIndex > -1
+        tsmViewDataSource.Enabled = lstDataSource.SelectedIndex > -1
+        tscNewGraphTemplate.Enabled = lstDataSource.SelectedIndex > -1
     End Sub
 
     ''' <summary>
@@ -381,7 +381,7 @@ Partial Public Class frmPLOTSY
                             Else
                                 tmpUnit = AxisCtr.ToString("0")
                             End If
-                            tmpYColID(0) = CInt(Graph(curDataSource(DSCtr).curGraphTemplateID).XAxisColID)
+                            tmpYColID(0) = Graph(curDataSource(DSCtr).curGraphTemplateID).XAxisColID
                         End If
                     Else
                         If ByUnits Then
@@ -396,8 +396,8 @@ Partial Public Class frmPLOTSY
                                 If .YAxisID + 1 = AxisCtr Then
                                     ReDim Preserve tmpYColID(tmpYColID.GetUpperBound(0) + 1)
                                     ReDim Preserve tmpThmColID(tmpThmColID.GetUpperBound(0) + 1)
-                                    tmpYColID(tmpYColID.GetUpperBound(0)) = CInt(.YColID)
-                                    tmpThmColID(tmpThmColID.GetUpperBound(0)) = CInt(.ThemeColID)
+                                    tmpYColID(tmpYColID.GetUpperBound(0)) = .YColID
+                                    tmpThmColID(tmpThmColID.GetUpperBound(0)) = .ThemeColID
                                 End If
                             End With
                         Next SerThmCtr

@@ -587,7 +587,7 @@ Partial Public Class frmPLOTSY
             pn = Pens.LightGray
             b = Brushes.LightGray
         Else
-            If CBool(CInt(e.State) And DrawItemState.Selected) = True Then
+            If CBool(e.State And DrawItemState.Selected) Then
                 pn = Pens.White
                 b = Brushes.White
             Else

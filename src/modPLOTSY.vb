@@ -2967,21 +2967,21 @@ Module modPLOTSY
 
 
             CL.title = CL.grp
-            CL.title.ht = CSng(.TitleSize)
+            CL.title.ht = .TitleSize
 
-            CL.ax.ht = CSng(.Axes(0).AxisSize)
+            CL.ax.ht = .Axes(0).AxisSize
             CL.ax.y = CL.grp.y + CL.grp.ht - CL.ax.ht
 
 
             'Calculate Position of Y Axes
             CL.ay1.y = CL.grp.y + CL.title.ht
             CL.ay1.wd = 500
-            If .Axes.GetUpperBound(0) >= 1 Then CL.ay1.wd = CSng(.Axes(1).AxisSize)
+            If .Axes.GetUpperBound(0) >= 1 Then CL.ay1.wd = .Axes(1).AxisSize
             CL.ay1.x = CL.grp.x
             CL.ay1.ht = CL.grp.ht - CL.title.ht - CL.ax.ht
             ' The Y2 width is reserved, at 500, even when the graph has no second Y axis.
             CL.ay2.wd = 500
-            If .Axes.GetUpperBound(0) >= 2 Then CL.ay2.wd = CSng(.Axes(2).AxisSize)
+            If .Axes.GetUpperBound(0) >= 2 Then CL.ay2.wd = .Axes(2).AxisSize
             CL.ay2.y = CL.grp.y + CL.title.ht
             CL.ay2.ht = CL.ay1.ht
             CL.ay2.x = CL.grp.x + CL.grp.wd - CL.ay2.wd
