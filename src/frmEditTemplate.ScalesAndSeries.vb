@@ -97,11 +97,9 @@ Partial Public Class frmEditTemplate
 
     Private Sub lstSeries_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstSeries.SelectedIndexChanged
 
-        Dim ID1, ID2, ID3 As Integer
-        Dim AxID As Integer
+        Dim ID1, ID3 As Integer
 
         ID1 = 0
-        AxID = 0
         ' Hides the series group while its controls are filled, so their change handlers skip
         ' writing back to the series; it is shown again at the end.
         grpSeriesTheme.Visible = False

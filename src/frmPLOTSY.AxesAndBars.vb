@@ -393,12 +393,9 @@ Partial Public Class frmPLOTSY
 
         With Graph(curDataSource(0).curGraphTemplateID)
             'initialise pen and brush
-            Dim curpen As Pen
-            Dim curbrush, txtBr As SolidBrush
+            Dim curbrush As SolidBrush
 
-            curpen = New Pen(Drawing.Color.Beige)
             curbrush = New SolidBrush(Drawing.Color.Beige)
-            txtBr = New SolidBrush(Drawing.Color.Beige)
             Dim BlackPen As New Pen(Drawing.Color.Black)
 
             Dim r As New RectangleF()
@@ -408,9 +405,6 @@ Partial Public Class frmPLOTSY
             gr.Clip = reg
 
 
-            Dim sf As New StringFormat
-            sf.Alignment = StringAlignment.Center
-            sf.LineAlignment = StringAlignment.Center
             Dim SeriesIDClustered() As Integer = {}
             Dim SeriesIDBar() As Integer = {}
 
@@ -573,13 +567,10 @@ Partial Public Class frmPLOTSY
                     Next i
                 Next j
             Next JSourceID
-            sf.Dispose()
             gr.ResetClip()
             reg.Dispose()
-            curpen.Dispose()
             BlackPen.Dispose()
             curbrush.Dispose()
-            txtBr.Dispose()
         End With
     End Sub
 #Region " UI elements "

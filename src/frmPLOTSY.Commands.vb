@@ -18,7 +18,7 @@ Partial Public Class frmPLOTSY
     ''' </summary>
     Private Sub DeleteGraph()
         Dim tmpGraphID As Integer
-        Dim i, j As Integer
+        Dim i As Integer
 
         If lstGraphTemplate.SelectedIndex = -1 Then Exit Sub
         tmpGraphID = lstGraphTemplate.SelectedIndex
@@ -112,9 +112,7 @@ Partial Public Class frmPLOTSY
 
     Private Sub lstDataSource_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles lstDataSource.DrawItem
         Dim curDS As clsDataSource
-        Dim tmpPen As Pen
         Dim tmpBrush As Brush
-        Dim tmpStr As String
         Dim tmpWidth As Integer
 
         e.DrawBackground()
@@ -124,17 +122,11 @@ Partial Public Class frmPLOTSY
         curDS = DataSource(e.Index)
         ' Selected rows get white text so it shows against the highlight background.
         If CType(e.State And DrawItemState.Selected, Boolean) Then
-            tmpPen = Pens.White
             tmpBrush = Brushes.White
         Else
-            tmpPen = Pens.Black
             tmpBrush = Brushes.Black
         End If
         tmpWidth = 0
-        tmpStr = "???"
-        If curDS.AppTypeID <> -1 Then
-            tmpStr = AppInfo(curDS.AppTypeID).AppType
-        End If
 
         e.Graphics.DrawString(curDS.ToString(), e.Font, tmpBrush, _
             New RectangleF(e.Bounds.X + tmpWidth, e.Bounds.Y, e.Bounds.Width - tmpWidth, e.Bounds.Height))
@@ -706,7 +698,6 @@ Partial Public Class frmPLOTSY
         frmEdit.Setup()
         frmEdit.Text = "Edit Graph Template - " & Graph(glbGraphID).ToString()
 
-        edtTemplate = New clsGraph
         ' The edit form works on the live template, so this copy is put back when the dialog is
         ' not closed with OK.
         edtTemplate = Graph(glbGraphID).Clone()

@@ -46,9 +46,6 @@ Partial Public Class frmPLOTSY
         gr.Clip = gr1
 
         'set up to draw bars
-        Dim sf As New StringFormat
-        sf.Alignment = StringAlignment.Center
-        sf.LineAlignment = StringAlignment.Center
         Dim numberOfBarSeries As Integer = 0
         Dim curValueType As Integer
         Dim curValue() As Double
@@ -346,7 +343,6 @@ Partial Public Class frmPLOTSY
 
         Next s
 
-        sf.Dispose()
         ' Clearing the clip keeps later drawing on this Graphics, such as the legend, from being
         ' confined to the plot area.
         gr.ResetClip()
@@ -462,10 +458,9 @@ Partial Public Class frmPLOTSY
                             dr.Height = ht * 0.8F
 
                             gr.FillRectangle(fillBrush, dr)
-                            Dim locpnt As PointF = dr.Location
                             ' DrawRectangle takes a Rectangle or four numbers, not a RectangleF,
                             ' so the swatch is rounded to whole units for its outline.
-                            dt = New Rectangle(Convert.ToInt32(locpnt.X), _
+                            dt = New Rectangle(Convert.ToInt32(dr.Location.X), _
                                 Convert.ToInt32(dr.Location.Y), _
                                 Convert.ToInt32(dr.Size.Width), _
                                 Convert.ToInt32(dr.Size.Height))

@@ -12,16 +12,12 @@ Partial Public Class frmPLOTSY
         Dim nChr As Integer                                                             'number of chrs position in file name
         Dim strName As String
         Dim NWD As New OpenFileDialog
-        Dim bolRefreshGraph As Boolean
         Dim intRefreshGraph As Integer = -1
         Dim intRefreshDataSource As Integer = -1
         Dim intFileType As Integer
         Dim intLoaded As Integer
 
         'set up dialog object
-        If lstGraphTemplate.SelectedIndex = -1 Then
-            bolRefreshGraph = True
-        End If
         NWD.Filter = "PLOTSY Graph (*.gph)|*.gph|PLOTSY Data Source (*.tdt)|*.tdt|PLOTSY Graph Template (*.grt)|*.grt"
         NWD.Multiselect = True
         ' Option Compare Text makes this type name match case-insensitive; Option Strict Off

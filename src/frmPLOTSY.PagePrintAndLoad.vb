@@ -13,7 +13,7 @@ Partial Public Class frmPLOTSY
         Dim curUnits As String
         Dim cnt As Integer
         Dim i, x, y, dsCnt As Integer
-        Dim j, k As Integer
+        Dim j As Integer
 
         RefreshCurrentPage = False
 
@@ -414,9 +414,7 @@ Partial Public Class frmPLOTSY
             Dim temp() As String
             temp = Directory.GetFiles(pathTemp, "*.tdt")
             Dim i As Integer
-            Dim id As Integer
 
-            id = -1
             For i = 0 To temp.GetUpperBound(0)
                 ' File names are reduced to bare names because AddTempFiles prefixes pathTemp
                 ' itself. Under Mono GetFiles gives "folder\/name", so the name is cut at either
@@ -568,10 +566,8 @@ Partial Public Class frmPLOTSY
         ' Index -1 is raised for an empty list, so only the background is drawn.
         If e.Index = -1 Then Exit Sub
         Dim b As Brush
-        Dim pn As Pen
         Dim g As Graphics
         Dim gt As clsGraph
-        Dim tp As String
         Dim lft As Integer
 
         gt = Graph(e.Index)
@@ -581,26 +577,18 @@ Partial Public Class frmPLOTSY
         ' Templates are greyed when no source is selected or their application type differs from
         ' the first selected source.
         If curDataSource.GetUpperBound(0) = -1 Then
-            pn = Pens.LightGray
             b = Brushes.LightGray
         ElseIf Graph(e.Index).AppTypeID <> curDataSource(0).AppTypeID Then
-            pn = Pens.LightGray
             b = Brushes.LightGray
         Else
             If CBool(e.State And DrawItemState.Selected) Then
-                pn = Pens.White
                 b = Brushes.White
             Else
-                pn = Pens.Black
                 b = Brushes.Black
             End If
         End If
 
         lft = 0
-        tp = "???"
-        If (gt.AppTypeID <> -1) Then
-            tp = AppInfo(gt.AppTypeID).AppType
-        End If
 
         g.DrawString(gt.ToString(), e.Font, b, New RectangleF(e.Bounds.X + lft, e.Bounds.Y, e.Bounds.Width - lft, e.Bounds.Height))
         e.DrawFocusRectangle()

@@ -477,10 +477,9 @@ Module modPLOTSY
 
         Public Overrides Function ToString() As String
             If Name = "" Then
-                Dim tmp As String = TitleText
                 ' An unnamed graph shows its first title line, with [DataSource] removed and the
                 ' other fields expanded.
-                Return UpdateGraphFields(tmp.Split(ControlChars.Cr)(0).Replace("[DataSource]", "").Trim, Me)
+                Return UpdateGraphFields(TitleText.Split(ControlChars.Cr)(0).Replace("[DataSource]", "").Trim, Me)
             End If
             Return Name
         End Function
@@ -490,17 +489,14 @@ Module modPLOTSY
         ''' between the two.
         ''' </summary>
         Public Function Clone() As clsGraph
-            Dim copy As New clsGraph
-            copy = CType(MemberwiseClone(), clsGraph)
+            Dim copy As clsGraph = CType(MemberwiseClone(), clsGraph)
             ReDim copy.SerThm(SerThm.GetUpperBound(0))
             Dim i As Integer, j As Integer
             For i = 0 To SerThm.GetUpperBound(0)
-                copy.SerThm(i) = New clsSerThm
                 copy.SerThm(i) = SerThm(i).Clone
             Next
             ReDim copy.Axes(Axes.GetUpperBound(0))
             For j = 0 To Axes.GetUpperBound(0)
-                copy.Axes(j) = New clsAxis
                 copy.Axes(j) = Axes(j).Clone
             Next
             Return copy
@@ -658,8 +654,7 @@ Module modPLOTSY
         If AxisID > curGraph.Axes.GetUpperBound(0) Then Return ""
         Dim serField As String = "[" & t & "Series]"
         Dim unitField As String = "[" & t & "Unit]"
-        Dim title As String = ""
-        title = curGraph.Axes(AxisID).TitleText
+        Dim title As String = curGraph.Axes(AxisID).TitleText
         If title.IndexOf(serField) <> -1 Then
             title = title.Replace(serField, GetSeriesTitle(curGraph, AxisID))
         End If
@@ -1074,8 +1069,7 @@ Module modPLOTSY
         ' once, and its ID stays the same for every graph and data source that uses it.
         For j = 0 To AppInfo.GetUpperBound(0)
             If AppInfo(j).AppType = AppType Then
-                AppID = j
-                Return AppID
+                Return j
             End If
         Next
 
@@ -1990,8 +1984,7 @@ Module modPLOTSY
         ' An unnamed graph is offered its first title line, with [DataSource] removed and the
         ' other fields expanded, cleaned by FixFilename.
         If curGraph.Name = "" Then
-            Dim tmp As String = curGraph.TitleText
-            Dim firstLine As String = tmp.Split(ControlChars.Cr)(0).Trim
+            Dim firstLine As String = curGraph.TitleText.Split(ControlChars.Cr)(0).Trim
             sfd.FileName &= FixFilename(UpdateGraphFields(firstLine.Replace("[DataSource]", "").Trim, curGraph))
         Else
             sfd.FileName &= FixFilename(curGraph.Name)
