@@ -35,7 +35,7 @@ Partial Public Class frmPLOTSY
                 End If
 
                 'Set up the font for the axis title
-                Dim titlefont As Font
+                Dim titleFont As Font
                 Dim titleBrush As SolidBrush
 
                 'make title font
@@ -99,9 +99,9 @@ Partial Public Class frmPLOTSY
                 Dim curPen As Pen
                 curPen = New Pen(Colours(.TicColourID).colour, LineStyle(.TicLineTypeID).Thickness)
                 curPen.DashStyle = CType(LineStyle(.TicLineTypeID).LineTypeID, Drawing2D.DashStyle)
-                Dim curPen2 As Pen
-                curPen2 = New Pen(Colours(.TicMinorColourID).colour, LineStyle(.TicMinorLineTypeID).Thickness)
-                curPen2.DashStyle = CType(LineStyle(.TicMinorLineTypeID).LineTypeID, Drawing2D.DashStyle)
+                Dim minorPen As Pen
+                minorPen = New Pen(Colours(.TicMinorColourID).colour, LineStyle(.TicMinorLineTypeID).Thickness)
+                minorPen.DashStyle = CType(LineStyle(.TicMinorLineTypeID).LineTypeID, Drawing2D.DashStyle)
 
                 Dim scaleFont As Font
                 scaleFont = New Font(Fonts(.ScaleFontID).fnt.FontFamily, Fonts(.ScaleFontID).fnt.Size * CL.txtscl, Fonts(.ScaleFontID).fnt.Style)
@@ -159,7 +159,7 @@ Partial Public Class frmPLOTSY
                 curTick = .calcMin
 
                 'Loop between the min and max, printing ticks and labels
-                Dim DoneMinorTicks As Double = 0
+                Dim MinorTickStep As Double = 0
                 ' calcInc must be positive, or the While loop would never end.
                 If .calcInc > 0 Then
                     While curTick <= .calcMax
@@ -194,15 +194,15 @@ Partial Public Class frmPLOTSY
                                 If Graph(curDataSource(0).curGraphTemplateID).Axes.GetUpperBound(0) >= 1 Then
                                     Dim strY1Unit As String
                                     strY1Unit = UpdateGraphFields(Graph(curDataSource(0).curGraphTemplateID).Axes(1).TitleText.Replace("[Y1Unit]", ""), Graph(curDataSource(0).curGraphTemplateID))
-                                    For curSite As Integer = 0 To Graph(curDataSource(0).curGraphTemplateID).SerThm.GetUpperBound(0)
-                                        If Graph(curDataSource(0).curGraphTemplateID).SerThm(curSite).SeriesKind = eSeriesKind.Cluster Then
-                                            If (Graph(curDataSource(0).curGraphTemplateID).SerThm(curSite).SeriesType And eSeriesType.Visible) = eSeriesType.Visible Then
+                                    For SerThmID As Integer = 0 To Graph(curDataSource(0).curGraphTemplateID).SerThm.GetUpperBound(0)
+                                        If Graph(curDataSource(0).curGraphTemplateID).SerThm(SerThmID).SeriesKind = eSeriesKind.Cluster Then
+                                            If (Graph(curDataSource(0).curGraphTemplateID).SerThm(SerThmID).SeriesType And eSeriesType.Visible) = eSeriesType.Visible Then
                                                 'series has to be visible to count for position on graph
                                                 curSeries += 1
 
                                                 If curSeries = curTick Then
                                                     Dim strSeries As String = ""
-                                                    strSeries = UpdateSeriesName(Graph(curDataSource(0).curGraphTemplateID), Graph(curDataSource(0).curGraphTemplateID).SerThm(curSite), 0)
+                                                    strSeries = UpdateSeriesName(Graph(curDataSource(0).curGraphTemplateID), Graph(curDataSource(0).curGraphTemplateID).SerThm(SerThmID), 0)
                                                     strSeries = strSeries.Replace(strY1Unit, "")
                                                     gr.DrawString(strSeries, scaleFont, scaleBrush, Convert.ToSingle(CL.drw.x + (.calcScale * ((curTick + (.calcInc / 2)) - .calcMin))), txtY, sf)
                                                     Exit For
@@ -210,7 +210,7 @@ Partial Public Class frmPLOTSY
                                             End If
                                         End If
 
-                                    Next curSite
+                                    Next SerThmID
                                 End If
                             Else
                                 ' Labels are divided by ScaleDivisorCalc, so ticks 0 to 5000 with
@@ -230,16 +230,16 @@ Partial Public Class frmPLOTSY
                             ' This is the spacing between minor ticks. calcInc 10 with TicMinor 5
                             ' gives 2, drawing at +2, +4, +6 and +8. TicMinor 1 draws none, and
                             ' minor ticks past calcMax are skipped.
-                            DoneMinorTicks = .calcInc / .TicMinor
+                            MinorTickStep = .calcInc / .TicMinor
                             For i As Integer = 1 To .TicMinor - 1
-                                minortick = curTick + (i * DoneMinorTicks)
+                                minortick = curTick + (i * MinorTickStep)
                                 If minortick <= .calcMax Then
                                     If (AxisID = 0) Then
                                         'scale
-                                        gr.DrawLine(curPen2, Convert.ToSingle(CL.drw.x + (.calcScale * (minortick - .calcMin))), t0m0, Convert.ToSingle(CL.drw.x + (.calcScale * (minortick - .calcMin))), t0m1)
+                                        gr.DrawLine(minorPen, Convert.ToSingle(CL.drw.x + (.calcScale * (minortick - .calcMin))), t0m0, Convert.ToSingle(CL.drw.x + (.calcScale * (minortick - .calcMin))), t0m1)
                                     Else
                                         'scale
-                                        gr.DrawLine(curPen2, t0m0, Convert.ToSingle(CL.drw.y + CL.drw.ht - (.calcScale * (minortick - .calcMin))), t0m1, Convert.ToSingle(CL.drw.y + CL.drw.ht - (.calcScale * (minortick - .calcMin))))
+                                        gr.DrawLine(minorPen, t0m0, Convert.ToSingle(CL.drw.y + CL.drw.ht - (.calcScale * (minortick - .calcMin))), t0m1, Convert.ToSingle(CL.drw.y + CL.drw.ht - (.calcScale * (minortick - .calcMin))))
                                     End If
                                 End If
                             Next
@@ -249,7 +249,7 @@ Partial Public Class frmPLOTSY
                 End If
                 scaleFont.Dispose()
                 curPen.Dispose()
-                curPen2.Dispose()
+                minorPen.Dispose()
                 scaleBrush.Dispose()
                 sf.Dispose()
 

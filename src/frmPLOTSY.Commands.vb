@@ -328,11 +328,11 @@ Partial Public Class frmPLOTSY
         If Me.Visible = False Then Exit Sub
 
         ' Refresh the screen image
-        If g IsNot Nothing Then g.Dispose()
-        If b IsNot Nothing Then b.Dispose()
-        b = New Bitmap(picGraph.Width, picGraph.Height)
-        g = Graphics.FromImage(b)
-        g.Clear(Color.FromKnownColor(KnownColor.ControlDark))
+        If pageGraphics IsNot Nothing Then pageGraphics.Dispose()
+        If pageBitmap IsNot Nothing Then pageBitmap.Dispose()
+        pageBitmap = New Bitmap(picGraph.Width, picGraph.Height)
+        pageGraphics = Graphics.FromImage(pageBitmap)
+        pageGraphics.Clear(Color.FromKnownColor(KnownColor.ControlDark))
 
         PicNum = sclPage.Value
         ' The page shows the selected data sources from the scroll value onward, one per panel,
@@ -346,11 +346,11 @@ Partial Public Class frmPLOTSY
             ' RefreshCurrentPage returns True.
             If pc(PicX).Width > 0 And pc(PicX).Height > 0 Then
                 If RefreshCurrentPage(pc(GrpID - PicNum).gr, GrpID, redraw) Then
-                    g.DrawImage(pc(PicX).bt, pc(PicX).Left, pc(PicX).Top)
+                    pageGraphics.DrawImage(pc(PicX).bt, pc(PicX).Left, pc(PicX).Top)
                 End If
             End If
         Next
-        picGraph.Image = b
+        picGraph.Image = pageBitmap
         picGraph.Refresh()
     End Sub
 

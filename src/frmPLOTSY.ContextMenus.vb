@@ -33,7 +33,7 @@ Partial Public Class frmPLOTSY
 	
 	
 	Private Sub tsmSaveGraphTemplate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscSaveGraphTemplate.Click, tsmSaveGraphTemplate.Click
-		Dim pp As SaveFileDialog
+		Dim sfd As SaveFileDialog
 		' Parts are concatenated with no separator added, so pathUser must end with a backslash.
 		' The trailing backslash here lets the file name be appended directly below.
 		Dim tempPath() As String = New String() {pathUser, AppInfo(Graph(glbGraphID).AppTypeID).AppType & "\"}
@@ -50,28 +50,28 @@ Partial Public Class frmPLOTSY
 				Exit Sub
 			End If
 		Next
-		pp = New SaveFileDialog
-		pp.Filter = "PLOTSY Graph Template (*.grt)|*.grt"
-		pp.FilterIndex = 0
-		pp.Title = "Save Graph Template"
+		sfd = New SaveFileDialog
+		sfd.Filter = "PLOTSY Graph Template (*.grt)|*.grt"
+		sfd.FilterIndex = 0
+		sfd.Title = "Save Graph Template"
 		' An empty name is replaced on the graph itself, not only in the dialog.
 		If Graph(glbGraphID).Name = "" Then Graph(glbGraphID).Name = "UnNamed"
-		pp.FileName = pathString & FixFilename((Graph(glbGraphID).Name))
+		sfd.FileName = pathString & FixFilename((Graph(glbGraphID).Name))
 		
 		'open dialog modal
-		If pp.ShowDialog = Windows.Forms.DialogResult.OK Then
-			If Not pp.FileName.EndsWith(".grt") Then pp.FileName += ".grt"
-			Dim rawFilename As String = Path.GetFileName(pp.FileName)
-			Dim folderPath As String = Path.GetFullPath(pp.FileName)
+		If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
+			If Not sfd.FileName.EndsWith(".grt") Then sfd.FileName += ".grt"
+			Dim rawFilename As String = Path.GetFileName(sfd.FileName)
+			Dim folderPath As String = Path.GetFullPath(sfd.FileName)
 			' Cuts the file name off the full path, leaving the folder with its trailing separator
 			' as the graph's Path.
 			folderPath = folderPath.Substring(0, folderPath.Length - rawFilename.Length)
 			Graph(glbGraphID).FileName = rawFilename
 			Graph(glbGraphID).Path = folderPath
-			System.IO.File.WriteAllText(pp.FileName, modPLOTSY.txtGraphTemplate(Graph(glbGraphID)))
+			System.IO.File.WriteAllText(sfd.FileName, modPLOTSY.txtGraphTemplate(Graph(glbGraphID)))
 		End If
-		pp.Dispose()
-		pp = Nothing
+		sfd.Dispose()
+		sfd = Nothing
 	End Sub
 	
 	Private Sub tscThemes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscThemes.Click, tsmThemes.Click, tsbThemes.Click, butThemes.Click

@@ -28,22 +28,22 @@ Partial Public Class frmPLOTSY
 
         If curDataSource.GetUpperBound(0) = -1 Then Exit Sub
         Dim tc As Integer = -1
-        Dim tp As New Pen(Color.Beige)
+        Dim linePen As New Pen(Color.Beige)
         Dim fillBrush As New SolidBrush(Color.Beige)
 
-        Dim fillBrush1 As New SolidBrush(Color.Beige)
-        Dim tp1 As New Pen(Color.Black)
+        Dim symbolBrush As New SolidBrush(Color.Beige)
+        Dim outlinePen As New Pen(Color.Black)
 
         'setup default drawing region
         Dim drw As RectangleF
         PosToRectF(CL.drw, drw)
 
         'set up clipping area
-        Dim gr1 As Region
-        gr1 = New Region(drw)
+        Dim clipRegion As Region
+        clipRegion = New Region(drw)
         ' Clip to the plot area so points and bars beyond the axis range are cut at its edge. The
         ' clip is cleared again before returning.
-        gr.Clip = gr1
+        gr.Clip = clipRegion
 
         'set up to draw bars
         Dim numberOfBarSeries As Integer = 0
@@ -155,7 +155,7 @@ Partial Public Class frmPLOTSY
                                     If .Axes(.SerThm(i).YAxisID + 1).calcMax - .Axes(.SerThm(i).YAxisID + 1).calcMin <= 0 Then Continue For
 
                                     'set the series pen
-                                    SetPen(.SerThm(i).ColorID, .SerThm(i).LineTypeID, cmbOverlayMode.SelectedIndex, s, tp)
+                                    SetPen(.SerThm(i).ColorID, .SerThm(i).LineTypeID, cmbOverlayMode.SelectedIndex, s, linePen)
 
                                     'setup a point array for the series
                                     Dim pnt() As PointF
@@ -248,7 +248,7 @@ Partial Public Class frmPLOTSY
                                     ReDim Preserve pnt(tc)
                                     'points for line or bar seires
                                     If (.SerThm(i).SeriesType And eSeriesType.Line) = eSeriesType.Line AndAlso tc >= 1 Then
-                                        gr.DrawLines(tp, pnt)
+                                        gr.DrawLines(linePen, pnt)
                                     End If
 
                                     'points for bar chart series
@@ -259,7 +259,7 @@ Partial Public Class frmPLOTSY
                                         uniqBarSrs = uniqBarSrs - 1
                                         If .SerThm(i).YColID <> -1 Then
                                             SetBrush(.SerThm(i).ColorID, cmbOverlayMode.SelectedIndex, s, fillBrush)
-                                            SetPen(.SerThm(i).ShapeOutColorID, -2, cmbOverlayMode.SelectedIndex, s, tp1)
+                                            SetPen(.SerThm(i).ShapeOutColorID, -2, cmbOverlayMode.SelectedIndex, s, outlinePen)
 
                                             'set up the inital possition of the chart
                                             Dim dr As RectangleF
@@ -283,7 +283,7 @@ Partial Public Class frmPLOTSY
 
                                                 'draws the chart onto the graphics object
                                                 gr.FillRectangle(fillBrush, dr)
-                                                gr.DrawRectangle(tp1, dr.X, dr.Y, dr.Width, dr.Height)
+                                                gr.DrawRectangle(outlinePen, dr.X, dr.Y, dr.Width, dr.Height)
                                             Next brs
                                         End If
                                     End If
@@ -291,8 +291,8 @@ Partial Public Class frmPLOTSY
                                     'points for point series
                                     If (.SerThm(i).SeriesType And eSeriesType.Point) = eSeriesType.Point AndAlso .SerThm(i).ShapeType <> 0 Then
                                         If (.SerThm(i).ShapeType And eShape.font) <> eShape.font Then
-                                            SetBrush(.SerThm(i).ColorID, cmbOverlayMode.SelectedIndex, s, fillBrush1)
-                                            SetPen(.SerThm(i).ShapeOutColorID, -2, cmbOverlayMode.SelectedIndex, s, tp1)
+                                            SetBrush(.SerThm(i).ColorID, cmbOverlayMode.SelectedIndex, s, symbolBrush)
+                                            SetPen(.SerThm(i).ShapeOutColorID, -2, cmbOverlayMode.SelectedIndex, s, outlinePen)
                                         End If
                                         ' ShapeSize is a half-size. Circles span twice it and are
                                         ' centred on the point.
@@ -300,11 +300,11 @@ Partial Public Class frmPLOTSY
                                         If (.SerThm(i).ShapeType And eShape.circle) = eShape.circle Then
                                             For pp = 0 To pnt.GetUpperBound(0)
                                                 If (.SerThm(i).ShapeType And eShape.filled) = eShape.filled Then
-                                                    gr.FillEllipse(fillBrush1, pnt(pp).X - shp, _
+                                                    gr.FillEllipse(symbolBrush, pnt(pp).X - shp, _
                                                         pnt(pp).Y - shp, shp * 2, shp * 2)
                                                 End If
                                                 If (.SerThm(i).ShapeType And eShape.outline) = eShape.outline Then
-                                                    gr.DrawEllipse(tp1, pnt(pp).X - shp, _
+                                                    gr.DrawEllipse(outlinePen, pnt(pp).X - shp, _
                                                         pnt(pp).Y - shp, shp * 2, shp * 2)
                                                 End If
                                             Next pp
@@ -325,10 +325,10 @@ Partial Public Class frmPLOTSY
                                                 ' Skips drawing when MakeShape gave no points.
                                                 If d.Length > 0 Then
                                                     If (.SerThm(i).ShapeType And eShape.filled) = eShape.filled Then
-                                                        gr.FillPolygon(fillBrush1, d)
+                                                        gr.FillPolygon(symbolBrush, d)
                                                     End If
                                                     If (.SerThm(i).ShapeType And eShape.outline) = eShape.outline Then
-                                                        gr.DrawPolygon(tp1, d)
+                                                        gr.DrawPolygon(outlinePen, d)
                                                     End If
                                                 End If
                                             Next pp
@@ -346,11 +346,11 @@ Partial Public Class frmPLOTSY
         ' Clearing the clip keeps later drawing on this Graphics, such as the legend, from being
         ' confined to the plot area.
         gr.ResetClip()
-        gr1.Dispose()
-        tp.Dispose()
-        tp1.Dispose()
+        clipRegion.Dispose()
+        linePen.Dispose()
+        outlinePen.Dispose()
         fillBrush.Dispose()
-        fillBrush1.Dispose()
+        symbolBrush.Dispose()
 
     End Sub
 
@@ -381,9 +381,9 @@ Partial Public Class frmPLOTSY
 
             'create the brushes and pens
             Dim fillBrush As New SolidBrush(Color.Beige)
-            Dim pen6 As New Pen(Color.Beige)
-            Dim pen7 As New Pen(Color.Beige)
-            Dim fillBrush1 As New SolidBrush(Color.Beige)
+            Dim outlinePen As New Pen(Color.Beige)
+            Dim linePen As New Pen(Color.Beige)
+            Dim symbolBrush As New SolidBrush(Color.Beige)
 
             'set up font and brushes
             InfFont = New Font(Fonts(.LegendFontID).fnt.FontFamily, Fonts(.LegendFontID).fnt.Size * CL.txtscl, Fonts(.LegendFontID).fnt.Style)
@@ -438,15 +438,15 @@ Partial Public Class frmPLOTSY
 
                         'display line series
                         If (.SerThm(ser).SeriesType And eSeriesType.Line) = eSeriesType.Line Then
-                            SetPen(.SerThm(ser).ColorID, .SerThm(ser).LineTypeID, cmbOverlayMode.SelectedIndex, s, pen7)
+                            SetPen(.SerThm(ser).ColorID, .SerThm(ser).LineTypeID, cmbOverlayMode.SelectedIndex, s, linePen)
                             ' Symbols sit in fixed columns from lyc: the line from 100 to 350, the
                             ' bar from 150 to 300, the point centred at 225 and the name from 400.
-                            gr.DrawLine(pen7, lyc + 100, lyr, lyc + 350, lyr)
+                            gr.DrawLine(linePen, lyc + 100, lyr, lyc + 350, lyr)
                         End If
                         'display bar chart
                         If (.SerThm(ser).SeriesType And eSeriesType.Bar) = eSeriesType.Bar Then
                             SetBrush(.SerThm(ser).ColorID, cmbOverlayMode.SelectedIndex, s, fillBrush)
-                            SetPen(.SerThm(ser).ShapeOutColorID, -2, cmbOverlayMode.SelectedIndex, s, pen6)
+                            SetPen(.SerThm(ser).ShapeOutColorID, -2, cmbOverlayMode.SelectedIndex, s, outlinePen)
 
                             Dim dr As New RectangleF
                             Dim dt As Rectangle
@@ -465,22 +465,22 @@ Partial Public Class frmPLOTSY
                                 Convert.ToInt32(dr.Size.Width), _
                                 Convert.ToInt32(dr.Size.Height))
 
-                            gr.DrawRectangle(pen6, dt)
+                            gr.DrawRectangle(outlinePen, dt)
                         End If
 
                         'display point series
                         If (.SerThm(ser).SeriesType And eSeriesType.Point) = eSeriesType.Point Then
 
-                            SetBrush(.SerThm(ser).ColorID, cmbOverlayMode.SelectedIndex, s, fillBrush1)
-                            SetPen(.SerThm(ser).ShapeOutColorID, -2, cmbOverlayMode.SelectedIndex, s, pen6)
+                            SetBrush(.SerThm(ser).ColorID, cmbOverlayMode.SelectedIndex, s, symbolBrush)
+                            SetPen(.SerThm(ser).ShapeOutColorID, -2, cmbOverlayMode.SelectedIndex, s, outlinePen)
                             tsng = .SerThm(ser).ShapeSize
                             st = .SerThm(ser).ShapeType
                             If (st And eShape.circle) = eShape.circle Then
                                 If (st And eShape.filled) = eShape.filled Then
-                                    gr.FillEllipse(fillBrush1, lyc + 225 - tsng, lyr - tsng, tsng * 2, tsng * 2)
+                                    gr.FillEllipse(symbolBrush, lyc + 225 - tsng, lyr - tsng, tsng * 2, tsng * 2)
                                 End If
                                 If (st And eShape.outline) = eShape.outline Then
-                                    gr.DrawEllipse(pen6, lyc + 225 - tsng, lyr - tsng, tsng * 2, tsng * 2)
+                                    gr.DrawEllipse(outlinePen, lyc + 225 - tsng, lyr - tsng, tsng * 2, tsng * 2)
                                 End If
                             Else
                                 Dim tpnt() As PointF
@@ -494,9 +494,9 @@ Partial Public Class frmPLOTSY
                                 Next p
                                 If d.Length > 0 Then
                                     If (st And eShape.filled) = eShape.filled Then
-                                        gr.FillPolygon(fillBrush1, d)
+                                        gr.FillPolygon(symbolBrush, d)
                                     End If
-                                    If (st And eShape.outline) = eShape.outline Then gr.DrawPolygon(pen6, d)
+                                    If (st And eShape.outline) = eShape.outline Then gr.DrawPolygon(outlinePen, d)
                                 End If
                             End If
                         End If
@@ -514,10 +514,10 @@ Partial Public Class frmPLOTSY
             InfFont.Dispose()
             InfTitleFont.Dispose()
             InfBrs.Dispose()
-            pen7.Dispose()
-            pen6.Dispose()
+            linePen.Dispose()
+            outlinePen.Dispose()
             fillBrush.Dispose()
-            fillBrush1.Dispose()
+            symbolBrush.Dispose()
         End With
 
     End Sub

@@ -272,7 +272,7 @@ Partial Public Class frmPLOTSY
                 Dim SerThmID As Integer
                 Dim DSCtr As Integer
                 Dim FoundCtr As Integer
-                Dim ColCtr As Integer
+                Dim FoundRow As Integer
                 Dim FoundMinMax As Boolean
                 Dim BarYColIDs() As Integer
                 Dim BarYValue() As Double
@@ -312,34 +312,34 @@ Partial Public Class frmPLOTSY
                         End If
                     Next SerThmID
                     'Find the min and max values between all the clusters by looping all rows in DataSource()
-                    '  For each one, determine the row (colctr) of the ThmCol for the current SerThm Theme, then find the min and max
+                    '  For each one, determine the row (FoundRow) of the ThmCol for the current SerThm Theme, then find the min and max
                     '  of the Cluster Yids at that row. 
                     For DSCtr = 0 To curDataSource.GetUpperBound(0)
                         ' Only data sources that use the same template as the first one
                         ' contribute.
                         If curDataSource(0).curGraphTemplateID = curDataSource(DSCtr).curGraphTemplateID Then
                             For FoundCtr = 0 To BarYValue.GetUpperBound(0)
-                                ColCtr = -1
+                                FoundRow = -1
                                 For clusterCtr = 0 To curDataSource(DSCtr).Data.GetUpperBound(1)
                                     ' The first row whose theme column equals the theme value
                                     ' exactly is used; later matching rows are ignored. Data is
                                     ' indexed by column, then row.
                                     If curDataSource(DSCtr).Data(BarThmColIDs(FoundCtr), clusterCtr) = BarYValue(FoundCtr) Then
-                                        ColCtr = clusterCtr
+                                        FoundRow = clusterCtr
                                         Exit For
                                     End If
                                 Next clusterCtr
-                                If ColCtr <> -1 Then
+                                If FoundRow <> -1 Then
                                     For clusterCtr = 0 To BarYColIDs.GetUpperBound(0)
                                         ' FoundMinMax starts True and marks that the next value
                                         ' seeds both tmpMin and tmpMax.
                                         If FoundMinMax Then
                                             FoundMinMax = False
-                                            tmpMin = curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), ColCtr)
-                                            tmpMax = curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), ColCtr)
+                                            tmpMin = curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), FoundRow)
+                                            tmpMax = curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), FoundRow)
                                         Else
-                                            If tmpMin > curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), ColCtr) Then tmpMin = curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), ColCtr)
-                                            If tmpMax < curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), ColCtr) Then tmpMax = curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), ColCtr)
+                                            If tmpMin > curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), FoundRow) Then tmpMin = curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), FoundRow)
+                                            If tmpMax < curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), FoundRow) Then tmpMax = curDataSource(DSCtr).Data(BarYColIDs(clusterCtr), FoundRow)
                                         End If
                                     Next clusterCtr
                                 End If

@@ -11,39 +11,39 @@ Partial Public Class frmPLOTSY
 
         Dim nChr As Integer                                                             'number of chrs position in file name
         Dim strName As String
-        Dim NWD As New OpenFileDialog
+        Dim ofd As New OpenFileDialog
         Dim intRefreshGraph As Integer = -1
         Dim intRefreshDataSource As Integer = -1
         Dim intFileType As Integer
         Dim intLoaded As Integer
 
         'set up dialog object
-        NWD.Filter = "PLOTSY Graph (*.gph)|*.gph|PLOTSY Data Source (*.tdt)|*.tdt|PLOTSY Graph Template (*.grt)|*.grt"
-        NWD.Multiselect = True
+        ofd.Filter = "PLOTSY Graph (*.gph)|*.gph|PLOTSY Data Source (*.tdt)|*.tdt|PLOTSY Graph Template (*.grt)|*.grt"
+        ofd.Multiselect = True
         ' Option Compare Text makes this type name match case-insensitive; Option Strict Off
         ' allows the late-bound call on sender
         Select Case sender.GetType.ToString
             Case "System.Windows.Forms.ToolStripMenuItem" 'selecting from menu 
                 'uses tag on the menu item to select filter property
-                NWD.FilterIndex = Convert.ToInt16(CType(sender, ToolStripMenuItem).Tag) + 1 'filter index starts at 1
+                ofd.FilterIndex = Convert.ToInt16(CType(sender, ToolStripMenuItem).Tag) + 1 'filter index starts at 1
             Case "System.Windows.Forms.ToolStripButton" 'using toolbar icons
                 'uses tag on the tool strip button to determine which filter is selected
-                NWD.FilterIndex = Convert.ToInt16(CType(sender, ToolStripButton).Tag) + 1 'filter index starts at 1
+                ofd.FilterIndex = Convert.ToInt16(CType(sender, ToolStripButton).Tag) + 1 'filter index starts at 1
             Case Else
                 'uses default filter index
-                NWD.FilterIndex = 1
+                ofd.FilterIndex = 1
         End Select
         ' Starts browsing in the user's own folder
-        NWD.InitialDirectory = modPLOTSY.pathUser
+        ofd.InitialDirectory = modPLOTSY.pathUser
         'open the dialog and load the file(s)
-        If NWD.ShowDialog = Windows.Forms.DialogResult.OK Then
-            For Each strName In NWD.FileNames
+        If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
+            For Each strName In ofd.FileNames
                 ' FileNames holds full paths, so the folder keeps its trailing separator, e.g.
                 ' "C:\Data\a.gph" gives nChr 7, folder "C:\Data\" and name "a.gph". Mono's dialog
                 ' gives "/" paths, so either separator counts.
                 nChr = strName.LastIndexOfAny({"\"c, "/"c}) 'position of the last path separator, splitting the folder from the file name
                 'type selected will determine which parts must be loaded
-                intFileType = NWD.FilterIndex
+                intFileType = ofd.FilterIndex
                 'load one at a time the more specific files about a graph
                 Select Case intFileType
                     Case 1 'Graphs contain data sources and graph templates
@@ -65,7 +65,7 @@ Partial Public Class frmPLOTSY
         End If
         ' The dialog is released before refreshing, since only the collected indices are needed
         ' from here
-        NWD.Dispose()
+        ofd.Dispose()
         ' Both indices stay -1 when the dialog is cancelled, so nothing is refreshed
         If intRefreshDataSource > -1 Then
             RefreshDataSource(intRefreshDataSource)

@@ -243,7 +243,7 @@ Partial Public Class frmPLOTSY
 
 
     Private Sub frmPLOTSY_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
-        Dim LogDataId As Integer = -1
+        Dim DataSourceId As Integer = -1
         Dim GraphTemplateId As Integer = -1
 
         If Not e.Data.GetDataPresent(DataFormats.FileDrop) Then
@@ -277,12 +277,12 @@ Partial Public Class frmPLOTSY
             ' A .gph file is loaded as both data and template, and the template only if the data
             ' loaded.
             If ext = ".gph" Then
-                LogDataId = LoadDataSource(path, fname)
-                If LogDataId >= 0 Then
+                DataSourceId = LoadDataSource(path, fname)
+                If DataSourceId >= 0 Then
                     GraphTemplateId = LoadGraphTemplate(path, fname)
                 End If
             ElseIf ext = ".tdt" Then
-                LogDataId = LoadDataSource(path, fname)
+                DataSourceId = LoadDataSource(path, fname)
             ElseIf ext = ".grt" Then
                 GraphTemplateId = LoadGraphTemplate(path, fname)
             Else
@@ -293,7 +293,7 @@ Partial Public Class frmPLOTSY
 
         If ErrString <> "" Then MessageBox.Show(ErrString)
         ' Only the last successfully loaded data source and template are selected after the loop.
-        If LogDataId >= 0 Then RefreshDataSource(LogDataId)
+        If DataSourceId >= 0 Then RefreshDataSource(DataSourceId)
         If GraphTemplateId >= 0 Then RefreshGraph(GraphTemplateId)
     End Sub
 
@@ -317,8 +317,8 @@ Partial Public Class frmPLOTSY
             End With
         Next
 
-        If b IsNot Nothing Then b.Dispose()
-        If g IsNot Nothing Then g.Dispose()
+        If pageBitmap IsNot Nothing Then pageBitmap.Dispose()
+        If pageGraphics IsNot Nothing Then pageGraphics.Dispose()
 
         If OnExitDeleteTemp = True Then
             Dim temp() As String
@@ -331,7 +331,7 @@ Partial Public Class frmPLOTSY
     End Sub
 
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPLOTSY_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim ag As Graphics
 
         'Calculate Scale factor, default screen = 96DPI

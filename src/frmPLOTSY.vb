@@ -33,8 +33,8 @@ Partial Public Class frmPLOTSY
     ''' Neither this bitmap nor the Graphics below is added to the components container, so the
     ''' Dispose override releases neither of them.
     ''' </summary>
-    Private b As System.Drawing.Bitmap
-    Private g As System.Drawing.Graphics
+    Private pageBitmap As System.Drawing.Bitmap
+    Private pageGraphics As System.Drawing.Graphics
 
     Friend WithEvents mnuViewToolbar As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents sclPage As System.Windows.Forms.VScrollBar

@@ -1269,10 +1269,10 @@ Module modPLOTSY
         ' The three defaults are appended before the file is checked, so they exist even when the
         ' file is missing. Lookups return the first match and fall back to index 0, so on a first
         ' load these become entry 0. Each call appends another set.
-        Dim foo() As String = {"Default Colour", "#ff0000"}
+        Dim clr() As String = {"Default Colour", "#ff0000"}
         Dim fnt() As String = {"Default Font", "Arial,14,B"}
         Dim ls() As String = {"Default Line Style", "solid,30"}
-        AddColour(foo)
+        AddColour(clr)
         AddFont(fnt)
         AddLineStyle(ls)
 
@@ -2998,15 +2998,15 @@ Module modPLOTSY
 
     Friend Function FixFilename(ByVal filename As String) As String
 
-        Dim pos() As String, [let]() As String
+        Dim badChars() As String, replacements() As String
         ' Characters not allowed in Windows file names become "-" or are removed, and tabs and
         ' line breaks become spaces. CrLf is listed before Cr and Lf so each pair becomes one
         ' space. "Vol: Age/Site" becomes "Vol- Age-Site".
-        pos = {"\", "/", ":", "*", "?", Chr(34), "<", ">", "|", "²", "3", Chr(9), Chr(13) & Chr(10), Chr(13), Chr(10)}
-        [let] = {"-", "-", "-", "-", "-", "", "", "", "-", "2", "3", " ", " ", " ", " "}
+        badChars = {"\", "/", ":", "*", "?", Chr(34), "<", ">", "|", "²", "3", Chr(9), Chr(13) & Chr(10), Chr(13), Chr(10)}
+        replacements = {"-", "-", "-", "-", "-", "", "", "", "-", "2", "3", " ", " ", " ", " "}
         Dim k As Integer
-        For k = 0 To pos.GetUpperBound(0)
-            filename = filename.Replace(pos(k), [let](k))
+        For k = 0 To badChars.GetUpperBound(0)
+            filename = filename.Replace(badChars(k), replacements(k))
         Next
         filename = Trim(filename)
         ' Sometimes if one of the replacement letters is a space, double spaces can result
@@ -3115,19 +3115,19 @@ Module modPLOTSY
 
         AutoLoadGraphTemplates = 0
 
-        Dim filt() As String = {pathProg & "AutoLoad\" & AppType & "\", _
+        Dim folders() As String = {pathProg & "AutoLoad\" & AppType & "\", _
                                 pathUser & "AutoLoad\" & AppType & "\", _
                                 pathTemp & "AutoLoad\" & AppType & "\"}
 
         Dim j As Integer
         Dim s As String
 
-        For j = 0 To filt.GetUpperBound(0)
-            If Directory.Exists(filt(j)) Then
-                For Each s In Directory.GetFiles(filt(j), "*.grt")
+        For j = 0 To folders.GetUpperBound(0)
+            If Directory.Exists(folders(j)) Then
+                For Each s In Directory.GetFiles(folders(j), "*.grt")
                     ' Just the file name: under Mono GetFiles gives "folder\/name", so it is cut at
                     ' either separator.
-                    LoadGraphTemplate(filt(j), Path.GetFileName(s))
+                    LoadGraphTemplate(folders(j), Path.GetFileName(s))
                     AutoLoadGraphTemplates += 1
                 Next
             End If
