@@ -573,8 +573,5 @@ Partial Public Class frmPLOTSY
             curbrush.Dispose()
         End With
     End Sub
-#Region " UI elements "
-
-#End Region
 
 End Class

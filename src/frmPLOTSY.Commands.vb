@@ -6,10 +6,6 @@ Imports Microsoft.Win32
 Partial Public Class frmPLOTSY
     Inherits System.Windows.Forms.Form
 
-#Region "Form Variables"
-
-#End Region
-
 #Region "Page Layout"
     ''' <summary>
     ''' The template after the deleted one takes its index. Data sources that pointed at the deleted
