@@ -493,7 +493,7 @@ Partial Public Class frmPLOTSY
                                 If .defThemeColID <> -1 Then
                                     For Each ss As String In themeWords
                                         For i2 As Integer = 0 To AppInfo(curDataSource(JSourceID).AppTypeID).Lookup(.defThemeColID).Words.GetUpperBound(0)
-                                            If AppInfo(curDataSource(JSourceID).AppTypeID).Lookup(.defThemeColID).Words(i2) = (ss) Then
+                                            If AppInfo(curDataSource(JSourceID).AppTypeID).Lookup(.defThemeColID).Words(i2) = ss Then
                                                 ReDim Preserve curThemeIDBarVals(curThemeIDBarVals.GetUpperBound(0) + 1)
                                                 curThemeIDBarVals(curThemeIDBarVals.GetUpperBound(0)) = i2
                                                 curThemeIDBar = 3

@@ -46,7 +46,7 @@ Partial Public Class frmPLOTSY
 				Directory.CreateDirectory(pathString)
 			End If
 			If Directory.Exists(pathString) = False Then
-				MessageBox.Show("Path could not be created!" & vbCrLf & (pathString))
+				MessageBox.Show("Path could not be created!" & vbCrLf & pathString)
 				Exit Sub
 			End If
 		Next
@@ -56,7 +56,7 @@ Partial Public Class frmPLOTSY
 		sfd.Title = "Save Graph Template"
 		' An empty name is replaced on the graph itself, not only in the dialog.
 		If Graph(glbGraphID).Name = "" Then Graph(glbGraphID).Name = "UnNamed"
-		sfd.FileName = pathString & FixFilename((Graph(glbGraphID).Name))
+		sfd.FileName = pathString & FixFilename(Graph(glbGraphID).Name)
 		
 		'open dialog modal
 		If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -76,14 +76,14 @@ Partial Public Class frmPLOTSY
 	
 	Private Sub tscThemes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscThemes.Click, tsmThemes.Click, tsbThemes.Click, butThemes.Click
 		SelectThemeRow(Graph(glbGraphID))
-		RefreshPagesVisible(Nothing, eRedraw.All)
+		RefreshPagesVisible(False, eRedraw.All)
 	End Sub
 	
 	Private Sub tscSeries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscSeries.Click, tsmSeries.Click, butSeries.Click, tsbSeries.Click
 		SelectSeries(Graph(glbGraphID))
 		' The layout is recalculated before the refresh so the redraw uses it.
 		CalcGraphLayout(curLayoutID, glbGraphID, chkGraphOnly.Checked, eMode.screen)
-		RefreshPagesVisible(Nothing, eRedraw.All)
+		RefreshPagesVisible(False, eRedraw.All)
 	End Sub
 
 	Private Sub lstGraphTemplate_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstGraphTemplate.MouseDown
