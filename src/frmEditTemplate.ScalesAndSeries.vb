@@ -151,7 +151,7 @@ Partial Public Class frmEditTemplate
         End If
     End Sub
 
-    Private Sub cmbColorLine_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesColor.SelectedIndexChanged
+    Private Sub cmbSeriesColor_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesColor.SelectedIndexChanged
 
         Dim ID As Integer
 
@@ -180,7 +180,7 @@ Partial Public Class frmEditTemplate
 
     End Sub
 
-    Private Sub cmbCurveType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesType.SelectedIndexChanged
+    Private Sub cmbSeriesType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesType.SelectedIndexChanged
 
         Dim ID As Integer
 
@@ -204,7 +204,7 @@ Partial Public Class frmEditTemplate
 
     End Sub
 
-    Private Sub cmbLineStyleLine_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesLineStyle.SelectedIndexChanged
+    Private Sub cmbSeriesLineStyle_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesLineStyle.SelectedIndexChanged
 
         Dim ID As Integer
 
@@ -221,7 +221,7 @@ Partial Public Class frmEditTemplate
 
     End Sub
 
-    Private Sub cmbAxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbYAxis.SelectedIndexChanged
+    Private Sub cmbYAxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbYAxis.SelectedIndexChanged
 
         Dim ID As Integer
 
@@ -383,7 +383,7 @@ Partial Public Class frmEditTemplate
 
     End Sub
 
-    Private Sub cmbXaxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbXPos.SelectedIndexChanged
+    Private Sub cmbXPos_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbXPos.SelectedIndexChanged
 
         If tbsEditGraph.Visible Then
             ' The first list item stores -1, and item n stores column n-1.
@@ -436,7 +436,7 @@ Partial Public Class frmEditTemplate
 
     End Sub
 
-    Private Sub txtCurvename_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSeriesname.TextChanged
+    Private Sub txtSeriesname_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSeriesname.TextChanged
 
         Dim ID As Integer
 

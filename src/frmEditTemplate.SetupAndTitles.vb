@@ -279,7 +279,7 @@ Partial Public Class frmEditTemplate
         DrawItemFont(e)
     End Sub
 
-    Private Sub lstLineStyles_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbLineStyleAG.DrawItem, cmbSeriesLineStyle.DrawItem
+    Private Sub cmbLineStyles_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbLineStyleAG.DrawItem, cmbSeriesLineStyle.DrawItem
         DrawItemLineStyle(e)
     End Sub
 
@@ -299,7 +299,7 @@ Partial Public Class frmEditTemplate
         grpSeriesTheme.Visible = False
     End Sub
 
-    Private Sub cmdLineAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectColumns.Click
+    Private Sub cmdSelectColumns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectColumns.Click
         SelectSeries(edtGraph)
         RefreshSeries()
         RefreshPagesVisible(False, eRedraw.All)

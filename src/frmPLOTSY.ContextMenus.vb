@@ -16,18 +16,18 @@ Partial Public Class frmPLOTSY
 		Me.Close()
 	End Sub
 	
-	Private Sub tscRenameRunDescription_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscRenameDataSourceDescription.Click
+	Private Sub tscRenameDataSourceDescription_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscRenameDataSourceDescription.Click
 		RenameDataSource()
 	End Sub
 	
 	
 	
-	Private Sub tscDeleteRunData_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscDeleteDataSource.Click
+	Private Sub tscDeleteDataSource_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscDeleteDataSource.Click
 		DeleteRun()
 	End Sub
 
 	
-	Private Sub tsmGraphTempDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscDeleteGraphTemplate.Click
+	Private Sub tscDeleteGraphTemplate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscDeleteGraphTemplate.Click
 		DeleteGraph()
 	End Sub
 	
