@@ -371,7 +371,9 @@ Partial Public Class frmPLOTSY
         Handles tsmCopy.Click, tsbCopy.Click
         If picGraph.Visible = True Then
             Clipboard.Clear()
-            Clipboard.SetImage(picGraph.Image)
+            ' A copy: Mono's clipboard reads the image only when another program asks, and by then
+            ' a redraw may have disposed pageBitmap (picGraph.Image).
+            Clipboard.SetImage(New Bitmap(picGraph.Image))
         End If
 
     End Sub

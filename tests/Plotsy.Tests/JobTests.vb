@@ -97,6 +97,33 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub CopiedGraphImageOutlivesTheNextRedraw()
+        Dim frm As frmPLOTSY = MainWindowWithTwoSources()
+        MakeGraph(0, 1, 2)
+        SelectSources(frm, 0)
+
+        frm.tsmCopy.PerformClick()
+        ' Another source drawn: the redraw disposes the page bitmap that was shown.
+        frm.lstDataSource.SetSelected(0, False)
+        frm.lstDataSource.SetSelected(1, True)
+
+        ' Another X program reads the copy; the window answers it while events are handled.
+        Dim xclip As New Diagnostics.ProcessStartInfo("xclip", "-o -selection clipboard -t BITMAP")
+        xclip.UseShellExecute = False : xclip.RedirectStandardOutput = True
+        Dim reader As Diagnostics.Process = Diagnostics.Process.Start(xclip)
+        Dim copied As New MemoryStream
+        Dim reading As Threading.Tasks.Task = reader.StandardOutput.BaseStream.CopyToAsync(copied)
+        Dim giveUp As Date = Now.AddSeconds(10)
+        Do Until reader.HasExited Or Now > giveUp
+            Application.DoEvents()
+        Loop
+        reading.Wait()
+        ' Mono's serialized Bitmap holds the page as a PNG.
+        Assert.Contains("PNG", System.Text.Encoding.ASCII.GetString(copied.ToArray()))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ExportGraphWritesEachImageFormatOffered()
         Dim root As String = Fresh()
         Dim frm As frmPLOTSY = MainWindow()
